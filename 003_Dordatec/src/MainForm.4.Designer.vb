@@ -1,0 +1,62 @@
+Partial Class MainForm
+    Inherits System.Windows.Forms.Form
+    Implements System.Windows.Forms.IMessageFilter
+
+    Friend WithEvents ToolStripSeparator15 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents input_quescore As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents setquevaluebt As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator16 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents savescore_bt As System.Windows.Forms.ToolStripButton
+    Friend WithEvents GroupBox_MainSetting As System.Windows.Forms.GroupBox
+    Friend WithEvents Identity As System.Windows.Forms.ComboBox
+    Friend WithEvents Identity_lb As System.Windows.Forms.Label
+    Friend WithEvents PageSize_lb As System.Windows.Forms.Label
+    Friend WithEvents PageSize As System.Windows.Forms.TextBox
+    Friend WithEvents additionalvalue As System.Windows.Forms.DataGridView
+    Friend WithEvents reportid As System.Windows.Forms.Label
+    Friend WithEvents ToolStripSeparator17 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TotalRow_lb As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ItemError_lb As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ItemErrorDisplay As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ErrorRowDisplay As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ErrDisplay As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents MultiOptionList As System.Windows.Forms.CheckedListBox
+    Friend WithEvents prepaperpath As System.Windows.Forms.Label
+    Friend WithEvents ToolStripButton5 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton7 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton18 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSplitButton1 As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents AutoRotateToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AutoCorrectToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripButton24 As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents ShowErrorsOnlyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BuildErrorListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ShowWholePaperToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator18 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents curpath_lb As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripButton25 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SplitContainer9 As System.Windows.Forms.SplitContainer
+    Friend WithEvents Panel7 As System.Windows.Forms.Panel
+    Friend WithEvents fitsize As System.Windows.Forms.ToolStripButton
+    Friend WithEvents temp_description As RichTextBox
+    Friend WithEvents ToolStripSeparator19 As ToolStripSeparator
+    Friend WithEvents settingToolStripMenuItem2 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator20 As ToolStripSeparator
+    Friend WithEvents settingToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AutoPageSize As CheckBox
+    Friend WithEvents GroupBox_OtherVariable As GroupBox
+    Friend WithEvents GroupBox_DataOrder As GroupBox
+    Friend WithEvents sortordergrid As DataGridView
+    Friend WithEvents ListOrder_lb As Label
+    Friend WithEvents Showrank_2 As RadioButton
+    Friend WithEvents showrank_1 As RadioButton
+    Friend WithEvents scanbutton_small As ToolStripButton
+    Friend WithEvents DeleteBordersToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ModifyTemplateToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents Listener As System.Windows.Forms.Timer
+    Friend WithEvents initalsize As ToolStripButton
+    Friend WithEvents ToolStripSeparator5 As ToolStripSeparator
+    Friend WithEvents CopyToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents Buttoncopy As Button
+End Class
