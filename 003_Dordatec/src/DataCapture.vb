@@ -43,6 +43,7 @@ Public Class DataCapture
         Imgdata = New ImageArray(Datarow.ImgData, True)
 
         Imgdata.BWCriticalValue = Datarow.Paper.BWCriticalValue
+        Imgdata.BarcodeBrightness = Datarow.BarcodeBrightness
         ' Images wider or taller than 2880 pixels are resized before any processing.
         If Imgdata.imgWidth > 2880 Or Imgdata.imgHeight > 2880 Then
             Imgdata.ReSize()
@@ -96,8 +97,12 @@ Public Class DataCapture
         If (Datarow.Paper.AutoCorrect And Datarow.IsNewRow) Then
             Dim s As Point = New Point(ImgP.GetStartX(Datarow.MyTemplate.StartLineMinDot.X, Datarow.MyTemplate.StartLine.X), ImgP.GetStartY(Datarow.MyTemplate.StartLineMinDot.Y, Datarow.MyTemplate.StartLine.Y))
 
-            Datarow.OriginFound = s
+            Datarow._OriginFound = s
+        ElseIf Datarow.IsNewRow Then
+            Datarow._OriginFound = Datarow.MyTemplate.Origin
         End If
+        ' Every box is read shifted by the origin's offset from the template's.
+        Datarow.Delta = New Point(Datarow.OriginFound.X - Datarow.MyTemplate.Origin.X, Datarow.OriginFound.Y - Datarow.MyTemplate.Origin.Y)
 
         If (Datarow.AddAngle <> 0 And Not Datarow.IsNewRow) Then
 
@@ -273,7 +278,7 @@ Public Class DataCapture
                         End If
                         subtypeNode.InnerText = bcresult(1)
 
-                        doc.Save(Datarow.Paper.PaperID & "/template_p" & Datarow.BelongsToPage & ".tmp")
+                        doc.Save(Datarow.Paper.PaperPath & "/template_p" & Datarow.BelongsToPage & ".tmp")
                     End Try
                 End If
 

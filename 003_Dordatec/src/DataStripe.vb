@@ -19,6 +19,7 @@ Public Class DataStripe
     Public NeedCovertToBlack As Boolean
     Public SaveAsColor As Boolean
     Public ShiftPercent As Double
+    Public BarcodeBrightness As Integer
     Public TimeStart As DateTime
     Public TimeEnd As DateTime
     Private _TimeUsed As TimeSpan

@@ -28,7 +28,7 @@ Public Class ExcelHelper
         'i（每列）、j（每行）
         For Each dt As DataTable In ds.Tables
             sheetbs += 1
-            Dim sheet As Sheet
+            Dim sheet As ISheet
             ' A table without a name gets a sheet named by its position, counting from 1.
             If dt.TableName <> String.Empty Then
                 sheet = book.CreateSheet(dt.TableName)
@@ -58,8 +58,30 @@ Public Class ExcelHelper
 End Class
 
 Class PDF_ImgExtraction
+    Implements IRenderListener
     Private imgPath As String
+    Private Results As List(Of String)
     Public Sub New()
+    End Sub
+
+    ''' <summary>
+    ''' Saves each image of the PDF larger than 50x50, page by page, as PNG in the temp folder
+    ''' (named like TIF_ImgExtraction's frames) and returns their paths in page order.
+    ''' </summary>
+    Public Function ExtractImage(ByVal pdfFile As String) As List(Of String)
+        imgPath = pdfFile
+        Results = New List(Of String)
+        Using parser As New PdfReaderContentParser(pdfFile)
+            For i As Integer = 1 To parser.NumberOfPages
+                parser.ProcessContent(i, Me)
+            Next
+        End Using
+        Return Results
+    End Function
+
+    Private Sub RenderImage(ByVal renderInfo As ImageRenderInfo) Implements IRenderListener.RenderImage
+        Dim imageName As String = System.IO.Path.GetTempPath() & "/" & New System.IO.FileInfo(imgPath).Name & ".P" & (Results.Count + 1)
+        If RenderImage(renderInfo, imageName) Then Results.Add(imageName)
     End Sub
 
     Private Function RenderImage(renderInfo As ImageRenderInfo, filepath As String) As Boolean

@@ -117,7 +117,7 @@ Partial Public Class MainForm
         PrintTempateStr = PrintTempateStr.Replace(vbCrLf, "")
         ' The match is greedy, so everything from the first [$info] to the last [/$info] is
         ' dropped.
-        PrintTempateStr = Text.RegularExpressions.Regex.Replace(PrintTempateStr, "\[\$info\](.*)\[\/\$info\]", "")
+        PrintTempateStr = Regex.Replace(PrintTempateStr, "\[\$info\](.*)\[\/\$info\]", "")
 
         QueLine = ""
         TempStr = ""
@@ -140,7 +140,7 @@ Partial Public Class MainForm
         ' Template files template_p1, template_p2, and so on are read until the first one that
         ' fails to load. Only a failure on the first file stops the report.
         For tempIndex = 1 To CurPaperConfig.TotalTempate
-            Dim xldoc As New Xml.XmlDocument
+            Dim xldoc As New System.Xml.XmlDocument
             ' With no resolver, the template's XML loads without fetching external DTDs or
             ' entities.
             xldoc.XmlResolver = Nothing
@@ -155,7 +155,7 @@ Partial Public Class MainForm
                 End If
             End Try
 
-            For Each xx As Xml.XmlNode In xldoc.SelectNodes("//itemlist/item")
+            For Each xx As System.Xml.XmlNode In xldoc.SelectNodes("//itemlist/item")
                 TItemlist(iCol) = xx.SelectSingleNode("title").InnerText
                 iCol += 1
             Next

@@ -203,7 +203,7 @@ Partial Public Class MainForm
 
 
         Dim excelbook As HSSFWorkbook = New HSSFWorkbook()
-        Dim excelsheet As NPOI.SS.UserModel.Sheet = excelbook.CreateSheet()
+        Dim excelsheet As NPOI.SS.UserModel.ISheet = excelbook.CreateSheet()
         Dim excelrowindex As Integer = 0
 
         Dim HasListTitle As Boolean = False
@@ -211,15 +211,15 @@ Partial Public Class MainForm
         ' before each CreateRow.
         excelsheet.CreateRow(0)
         'fill the loop area
-        Dim headfont As NPOI.SS.UserModel.Font = excelbook.CreateFont()
+        Dim headfont As NPOI.SS.UserModel.IFont = excelbook.CreateFont()
         headfont.IsItalic = False
         headfont.Boldweight = 100
         headfont.FontHeightInPoints = 12
-        Dim headstyle As NPOI.SS.UserModel.CellStyle = excelbook.CreateCellStyle()
-        headstyle.FillForegroundColor = NPOI.HSSF.Util.HSSFColor.LIGHT_TURQUOISE.index
-        headstyle.FillPattern = FillPatternType.SOLID_FOREGROUND
-        headstyle.BorderRight = CellBorderType.THIN
-        headstyle.BorderBottom = CellBorderType.THIN
+        Dim headstyle As NPOI.SS.UserModel.ICellStyle = excelbook.CreateCellStyle()
+        headstyle.FillForegroundColor = NPOI.HSSF.Util.HSSFColor.LightTurquoise.Index
+        headstyle.FillPattern = FillPattern.SolidForeground
+        headstyle.BorderRight = NPOI.SS.UserModel.BorderStyle.Thin
+        headstyle.BorderBottom = NPOI.SS.UserModel.BorderStyle.Thin
         headstyle.SetFont(headfont)
 
         Dim hssfpat As HSSFPatriarch = excelsheet.CreateDrawingPatriarch()
@@ -265,9 +265,9 @@ Partial Public Class MainForm
             If reportdatalist.Rows(qIndex).Cells("isanswer").Value.ToString <> "1" Then Continue For
 
             excelrowindex += 1  '增加一行
-            Dim excelrow As NPOI.SS.UserModel.Row = excelsheet.CreateRow(excelrowindex)
+            Dim excelrow As NPOI.SS.UserModel.IRow = excelsheet.CreateRow(excelrowindex)
             Dim excelcolumnindex As Integer = 0
-            Dim excelcell As NPOI.SS.UserModel.Cell = excelrow.CreateCell(excelcolumnindex)
+            Dim excelcell As NPOI.SS.UserModel.ICell = excelrow.CreateCell(excelcolumnindex)
 
             '对于每一个学生，找到学生的id
             Dim recordid As Integer = reportdatalist.Rows(qIndex).Cells("id").Value.ToString

@@ -3,7 +3,7 @@ Imports System.Xml
 Imports System.Text.RegularExpressions
 Imports Microsoft.Win32
 Imports System.Data.OleDb
-Imports ElaGraph
+Imports ZedGraph
 Imports System.Management
 Imports ICSharpCode.SharpZipLib
 Imports ICSharpCode.SharpZipLib.Zip
@@ -188,8 +188,8 @@ Partial Public Class MainForm
     End Sub
 
     Public Function CreateBarchart(ByVal title As String, ByVal labels() As String, ByVal xAxisLabel As String, ByVal yAxislabel As String, ByVal values() As Double) As System.Drawing.Image
-        Dim graph1 As New ElaGraph.ElaGraphControl
-        Dim MyGraphPane As ElaGraph.GraphPane
+        Dim graph1 As New ZedGraph.ZedGraphControl
+        Dim MyGraphPane As ZedGraph.GraphPane
         Dim img As System.Drawing.Image
 
         'get graph pane
@@ -202,7 +202,7 @@ Partial Public Class MainForm
         Dim bi As BarItem = MyGraphPane.AddBar("", Nothing, values, Color.Purple)
         ' Bar labels use the N0 format, so values show without decimals.
         BarItem.CreateBarLabels(MyGraphPane, True, "N0")
-        bi.Bar.Fill = New ElaGraph.Fill(Color.Blue)
+        bi.Bar.Fill = New ZedGraph.Fill(Color.Blue)
         MyGraphPane.XAxis.Scale.TextLabels = labels
         MyGraphPane.XAxis.Type = AxisType.Text
         MyGraphPane.XAxis.MajorTic.IsBetweenLabels = True
@@ -328,7 +328,7 @@ Partial Public Class MainForm
         Dim tmpscore As Double = 0
         ' Any other action falls through, and the function returns 0, the Double default.
         Select Case que.CurQueAction
-            Case AddSpecQue.ReportQue.Actions.Add  '加：加号类型将取所有计数和
+            Case AddSpecQue.ReportQue.Actions.Sum  '加：加号类型将取所有计数和
                 ' Missing children are reported and add nothing to the sum.
                 For Each tmpque As AddSpecQue.ReportQue In que.ChildrenQues
                     If scoretable.ContainsKey(tmpque.CurQueTitle) Then
@@ -347,7 +347,7 @@ Partial Public Class MainForm
                     MsgBox("SSOMR ERROR 1003.0")
                 End If
                 Return tmpscore
-            Case AddSpecQue.ReportQue.Actions.minimum '最小
+            Case AddSpecQue.ReportQue.Actions.MIN '最小
                 ' The first child seeds the minimum; missing later children are reported and
                 ' skipped.
                 If scoretable.ContainsKey(que.ChildrenQues(0).CurQueTitle) Then
@@ -365,7 +365,7 @@ Partial Public Class MainForm
                     MsgBox("SSOMR ERROR 1003.2")
                 End If
                 Return tmpscore
-            Case AddSpecQue.ReportQue.Actions.Maximum '最大
+            Case AddSpecQue.ReportQue.Actions.MAX '最大
                 ' The first child seeds the maximum; missing later children are reported and
                 ' skipped.
                 If scoretable.ContainsKey(que.ChildrenQues(0).CurQueTitle) Then
@@ -546,8 +546,8 @@ Partial Public Class MainForm
             ' The paper is closed and its connection disposed before deleting, so its files are
             ' not held open.
             ClosePaper()
-            mdb.Dispose()
             Try
+                mdb.Dispose()
                 ' History is removed before the deletion, so it is gone even if the deletion
                 ' fails.
                 DelPathHistory(path)

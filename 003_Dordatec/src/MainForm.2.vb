@@ -20,9 +20,11 @@ Partial Public Class MainForm
             InitCacheLabel()
         End Set
     End Property
-    Private Sub MainForm_Load(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub MainForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Me.Text = Me.ProductName
         Me.Version_lb.Text = ProductVer
+        PorductTitle = Me.ProductName & " " & ProductVer
+        Error_connection_Message = My.Resources.Msg1
         ' The form stays disabled unless CheckPsw finds no accounts. When CheckReg fails, nothing
         ' below runs and it stays disabled.
         Me.Enabled = False
@@ -112,13 +114,13 @@ Partial Public Class MainForm
         reportlist.ExpandAll()
     End Sub
     Public Sub GetLanguage()
-        ' Only these three cultures are mapped. Any other culture leaves UILanguage unchanged.
+        ' zh-hk and zh-cn are mapped to their languages; any other culture gets English.
         Select Case Globalization.CultureInfo.CurrentUICulture.Name.ToLower
             Case "zh-hk"
                 UILanguage = Language.CHT
             Case "zh-cn"
                 UILanguage = Language.CHS
-            Case "en-us"
+            Case Else
                 UILanguage = Language.ENG
         End Select
     End Sub

@@ -6,7 +6,7 @@ Imports Dordatec.Report
 Imports System.Text
 Imports Dordatec.Indexing
 Imports Dordatec.Views
-Imports ElaGraph.Presentation
+Imports ZedGraph
 Imports System.ComponentModel
 Imports System.Runtime.InteropServices
 
@@ -63,6 +63,11 @@ Partial Public Class MainForm
         Random = 6
     End Enum
 
+    Public Enum PLAYERMODE As Integer
+        ALL = 1
+        [ERROR] = 2
+    End Enum
+
     ''' <summary>
     ''' 自动选择填涂点
     ''' </summary>
@@ -101,7 +106,7 @@ Partial Public Class MainForm
     ''' </summary>
     Public Sub ImageIndexingLogging(ByVal Content As String, _
                            Optional ByVal ft As Font = Nothing, _
-                           Optional ByVal col = Nothing)
+                           Optional ByVal col As Object = Nothing)
         Content += Environment.NewLine
         ' The length before appending marks where the new text starts, so only the added line is
         ' styled and earlier colours are kept.

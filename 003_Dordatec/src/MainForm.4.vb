@@ -290,10 +290,30 @@ Partial Public Class MainForm
         ScanIconReady = True
     End Sub
 
+    ''' <summary>
+    ''' Marks page PageID's scan icon as the page being scanned, the pages before it as done and
+    ''' the pages after it as waiting.
+    ''' </summary>
+    Public Sub PrepareForPage(ByVal PageID As Integer)
+        For i As Integer = 1 To CurPaperConfig.TotalTempate
+            Dim icons() As Control = Panel7.Controls.Find("page_icon_" & i, False)
+            Dim titles() As Control = Panel7.Controls.Find("page_tit_" & i, False)
+            If icons.Length = 0 Or titles.Length = 0 Then Continue For
+            If i < PageID Then
+                CType(icons(0), PictureBox).Image = My.Resources.ok1
+            ElseIf i = PageID Then
+                CType(icons(0), PictureBox).Image = My.Resources.scanning
+            Else
+                CType(icons(0), PictureBox).Image = My.Resources.waitforscan
+            End If
+            titles(0).ForeColor = If(i = PageID, Color.Red, Color.Black)
+        Next
+    End Sub
+
     Public Sub ShowScanningProgress()
         SplitContainer9.Panel1Collapsed = False
         SetScanIconReady()
-        ScanningPageID = CurrentPageID
+        ScanningPageID = Math.Max(CurrentPageID, 1)
         PrepareForPage(CurrentPageID)
     End Sub
 
@@ -316,6 +336,9 @@ Partial Public Class MainForm
         CurrentDataStripe.BelongsToPage = ScanningPageID
         CurrentDataStripe.ShareRamPosID = ShareRamPosID
         CurrentDataStripe.AfterCaptureing = callback
+        CurrentDataStripe.NeedCovertToBlack = NeedCovertToBlack
+        CurrentDataStripe.SaveAsColor = SaveAsColor
+        CurrentDataStripe.BarcodeBrightness = BarcodeBrightness
 
         Dim cellstartID As Integer = GetAbsStartIndex(ScanningPageID)
         For i As Integer = cellstartID To CurrentDataStripe.Cell.Length + cellstartID - 1
@@ -332,7 +355,7 @@ Partial Public Class MainForm
             If IsNumeric(Me.dy.Text) Then start.Y += CInt(Me.dy.Text)
 
             CurrentDataStripe.IsNewRow = False
-            CurrentDataStripe.OriginFound = start
+            CurrentDataStripe._OriginFound = start
             CurrentDataStripe.RowIndexInDataGrid = RowIndex
             CurrentDataStripe.AddAngle = Double.Parse(Me.rt.Text)
 

@@ -72,12 +72,15 @@ Partial Public Class MainForm
 #End Region
 
     Private Sub processSelectedImages()
-        ' Handlers are attached only here, once per controller.
+        ' The handlers are attached once to whichever controller is current, also one that a
+        ' scan or a re-read left.
         If CurrentCache Is Nothing Then
             CurrentCache = New CacheController(MaxTempImgAllow, True)
-            AddHandler CurrentCache.OnItemCompleted, AddressOf OnItemCompleted
-            AddHandler CurrentCache.OnTaskCompleted, AddressOf OnProcessCompleted
         End If
+        RemoveHandler CurrentCache.OnItemCompleted, AddressOf OnItemCompleted
+        RemoveHandler CurrentCache.OnTaskCompleted, AddressOf OnProcessCompleted
+        AddHandler CurrentCache.OnItemCompleted, AddressOf OnItemCompleted
+        AddHandler CurrentCache.OnTaskCompleted, AddressOf OnProcessCompleted
         Dim i As Integer = 0, len As Integer = 0
         ' After one full pass i equals the row count and the loop ends. With no rows it does not
         ' run.
@@ -124,9 +127,6 @@ Partial Public Class MainForm
         CurrentCache.StartProcessing()
     End Sub
 
-    Public Property MaxTempImgAllow As Integer
-    Private Property viewer As MyFLashPlayer
-    Private Property errormodeviewer As MyFLashPlayer
 
     ''' <summary>
     ''' par is a row index; that row is marked done and scrolled into view.
@@ -432,7 +432,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Yes saves before closing, Cancel keeps the form open, and No closes without saving.
     ''' </summary>
-    Private Sub MainForm_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub MainForm_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         If CurPaperConfig.DataHasChanged Then
             Dim ans As MsgBoxResult = AskForSaving()
             If ans = MsgBoxResult.Yes Then
@@ -443,7 +443,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub MainForm_Disposed(sender As Object, e As System.EventArgs)
+    Private Sub MainForm_Disposed(sender As Object, e As System.EventArgs) Handles MyBase.Disposed
         ' File.Delete does not throw when the file is absent.
         File.Delete(System.Environment.GetFolderPath(System.Environment.SpecialFolder.InternetCache) & "/genxml.dat")
     End Sub

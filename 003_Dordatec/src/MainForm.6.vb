@@ -177,6 +177,8 @@ Partial Public Class MainForm
         scanbutton_small.Enabled = False
         Me.Enabled = False
         doscan()
+        ' A scan that started re-enables the form in EndingScan; one that could not start does here.
+        If Not IsMsgfilterOn Then Me.Enabled = True
         scanbutton_big.Enabled = True
         scanbutton_small.Enabled = True
 
@@ -420,7 +422,7 @@ Partial Public Class MainForm
         Callreport()
     End Sub
 
-    Private Sub MainForm_ResizeEnd(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MainForm_ResizeEnd(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.ResizeEnd
         SetMaintoCenter()
     End Sub
 
@@ -689,7 +691,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub Button1_Click_2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Buttoncopy.Click
-        CallCopyPaper(info_title.Text, prepaperpath.Text)
+        CallCopyPaper(System.IO.Path.GetFileName(prepaperpath.Text), prepaperpath.Text)
 
     End Sub
 

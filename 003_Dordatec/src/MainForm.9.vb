@@ -292,7 +292,7 @@ Partial Public Class MainForm
                 ' item's position on its page.
                 Dim j = 0
                 For Each node As XmlNode In objXML.SelectNodes("//itemlist/item")
-                    If CInt(System.Enum.Parse(GetType(DataCell.DataType), node.SelectSingleNode("type").InnerText)) = DataCell.DataType.ANSWER Then
+                    If CInt(System.Enum.Parse(GetType(DataCell.DataType), node.SelectSingleNode("type").InnerText)) = DataCell.DataType.choice Then
                         CurPaperConfig.Template(i - 1).SampleImages(j) = New TemplateConfig.QueSampleImage(j, node.SelectNodes("boxlist/box").Count, CurPaperConfig.PaperPath)
                     End If
                     ' Titles must be unique within a page. On a duplicate the first node is kept

@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
     Implements System.Windows.Forms.IMessageFilter

@@ -111,14 +111,14 @@ Partial Public Class MainForm
     Private IsTrialAccount As Boolean
     Private DebugMode As Boolean
     Private IsMsgfilterOn As Boolean
-    Public CurPaperConfig As PaperConfig
+    Public CurPaperConfig As New PaperConfig
     Public PaperRootPath As String
     ''' <summary>
     ''' ADO.NET does not guarantee that OleDbConnection members are thread safe, so this connection
     ''' belongs to one thread at a time. Work on background threads needs its own connection or must
     ''' not overlap with use on the UI thread.
     ''' </summary>
-    Public mdb As OleDbConnection
+    Public mdb As New OleDbConnection
     Private viewerPath As String
     Public FontPath As String
     Private IsFirstTimeRun As Boolean
@@ -147,7 +147,7 @@ Partial Public Class MainForm
     ''' Arrays declared without bounds are Nothing until assigned. Calling UBound or For Each on
     ''' them before then throws.
     ''' </summary>
-    Private ColCoor() As String
+    Private ColCoor(0) As String
     Private boxvaluestr() As String
     Private boxrootstr() As String
 
@@ -179,8 +179,8 @@ Partial Public Class MainForm
 
     Private PrePage As Integer
     Private ListMode As Integer
-    Public DefaultSettingForSolid As String
-    Public DefaultSettingForDotted As String
+    Public DefaultSettingForSolid As String = "10,20,1.2"
+    Public DefaultSettingForDotted As String = "15,5,1.3"
     Private PlayingRowIndex As Integer
     Private PlayingColIndex As Integer
     Private AutoSelectMode As PlayingMode
@@ -192,7 +192,7 @@ Partial Public Class MainForm
     ''' consistent. A BackgroundWorker started from the UI thread raises ProgressChanged and
     ''' RunWorkerCompleted there, while DoWork runs on a pool thread.
     ''' </summary>
-    Public WorkerList As LinkedList(Of BackgroundWorker)
+    Public WorkerList As New LinkedList(Of BackgroundWorker)
 
 
     ''' <summary>
@@ -222,14 +222,14 @@ Partial Public Class MainForm
                     ByVal lpWindowName As String) As Integer
 
     Private waitingquireCallback As Boolean
-    Private tw As Dordatec.TwainLib.Twain
+    Private tw As New Dordatec.TwainLib.Twain
     ''' <summary>
     ''' Hashtable.Add throws on a key that is already present, while assigning through the indexer
     ''' overwrites it. Repeated notifications for the same file therefore need the indexer or a
     ''' ContainsKey check. Hashtable allows one writer with many readers, so concurrent writes must
     ''' be locked.
     ''' </summary>
-    Private notifiedfiles As Hashtable
+    Private notifiedfiles As New Hashtable
     ''' <summary>
     ''' Unless SynchronizingObject is set, FileSystemWatcher raises its events on thread-pool
     ''' threads, so handlers must marshal to the UI thread before touching controls. One file write

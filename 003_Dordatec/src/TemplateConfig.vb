@@ -110,7 +110,7 @@ Public Class TemplateConfig
         End Set
     End Property
 
-    Public QueXMLMapping As Dictionary(Of String, XmlNode)
+    Public QueXMLMapping As New Dictionary(Of String, XmlNode)
 
     ''' <summary>
     ''' Sample images of one question, with one ImageArray per answer option.

@@ -22,7 +22,7 @@ Public Class addnew
     Private Sub addnew_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The month is not zero-padded, so March gives a folder ending in "_3".
         Dim m As String = CStr(Year(Now)) + "_" + CStr(Month(Now))
-        savepath.Text = Application.StartupPath & "\Questionaire\" & m
+        savepath.Text = Application.StartupPath & "/questionaire/" & m
         ' Packs the form size into one integer as Width * 10000 + Height, e.g. 450 x 300 gives
         ' 4500300; it splits back cleanly only while Height stays below 10000.
         Call WizardHandler.SendCmd(WizardHandler.Cmds.ShowNewBox, Me.Width * 10000 + Me.Height)
@@ -68,7 +68,7 @@ Public Class addnew
                     boxtype = "solid"
                     p = "true"
                 End If
-                pid = savepath.Text & "\" & titlestr.Text
+                pid = savepath.Text & "/" & titlestr.Text
                 ' Without an overwrite flag, File.Copy throws if the target exists; the folder was
                 ' just created, so it cannot exist yet.
                 System.IO.File.Copy(System.Windows.Forms.Application.StartupPath & "/template/db.mdb", pid & "\data.mdb")
@@ -92,8 +92,8 @@ Public Class addnew
                 MsgBox(My.Resources.Addnew4, MsgBoxStyle.Information)
                 MainForm.AddPathHistory(titlestr.Text, pid)
                 MainForm.loadquelist(pid)
-                NewProjectFilePath = pid + "\info.pap"
-                MainForm.ShowPaperInfo(NewProjectFilePath)
+                NewProjectFilePath = pid + "/info.pap"
+                MainForm.ShowPaperInfo(pid)
                 ' Sends 1 after creation, as cancel sends 0; neither can match a packed size,
                 ' which is at least 10000 once the width is 1 or more.
                 WizardHandler.SendCmd(WizardHandler.Cmds.ShowNewBox, 1)
