@@ -53,7 +53,6 @@ Public Class AddSpecQue
     End Class
 
     Private Sub AddSpecQue_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        specquetypeip.SelectedIndex = 0
     End Sub
     Public Property ResultQue As ReportQue
     ''' <summary>
@@ -62,6 +61,7 @@ Public Class AddSpecQue
     Public Sub Init(ques As List(Of ReportQue))
         ResultQue = New ReportQue(ReportQue.Types.JoinQue, "")
         quetitleip.Text = ""
+        specquetypeip.SelectedIndex = 0
         availablelist.Items.Clear()
         selectedlist.Items.Clear()
 
@@ -74,6 +74,7 @@ Public Class AddSpecQue
 
     Public Sub Edit(que As ReportQue)
         quetitleip.Text = que.CurQueTitle
+        specquetypeip.SelectedIndex = que.CurQueAction
         selectedlist.Items.Clear()
         availablelist.ClearSelected()
         For Each item As ReportQue In que.ChildrenQues
@@ -140,6 +141,7 @@ Public Class AddSpecQue
             Exit Sub
         End If
         ResultQue.CurQueTitle = quetitleip.Text
+        ResultQue.CurQueAction = specquetypeip.SelectedIndex
         Me.DialogResult = Windows.Forms.DialogResult.OK
     End Sub
 End Class

@@ -354,6 +354,8 @@ Partial Public Class MainForm
         Dim J As Integer = 0
         Dim IsComBine As Boolean
         Dim I As Integer = 0
+        ' The rows are written back with score 0, so scores and ranks must be counted again.
+        CurPaperConfig.ScoreCounted = False
 
 
         ReOpenMDB()

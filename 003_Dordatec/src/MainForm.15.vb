@@ -46,6 +46,7 @@ Partial Public Class MainForm
             outformat = "pdf"
         Else
             If savepath.Text = "" Then savepath.Text = CurPaperConfig.PaperPath & "/output.html"
+            savepath.Text = IO.Path.ChangeExtension(savepath.Text, ".html")
         End If
 
         ' CRLF pairs are stripped because "." in the patterns below does not match line breaks.

@@ -260,9 +260,9 @@ Partial Public Class MainForm
             QueCounter = 0
             AnaString = ""
 
-            ' Rows whose isanswer is not "1" are skipped entirely. They take no Excel row and do
-            ' not advance ShowRankNo.
-            If reportdatalist.Rows(qIndex).Cells("isanswer").Value.ToString <> "1" Then Continue For
+            ' The answer key's rows are skipped entirely. They take no Excel row and do not advance
+            ' ShowRankNo.
+            If reportdatalist.Rows(qIndex).Cells("isanswer").Value.ToString = "1" Then Continue For
 
             excelrowindex += 1  '增加一行
             Dim excelrow As NPOI.SS.UserModel.IRow = excelsheet.CreateRow(excelrowindex)

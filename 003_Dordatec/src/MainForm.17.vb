@@ -47,16 +47,17 @@ Partial Public Class MainForm
         Dim contpdf As New iTextSharp.text.pdf.PdfPTable(4)
         Dim titlepdf As New iTextSharp.text.pdf.PdfPTable(1)
 
+        If IO.File.Exists(Application.StartupPath & "/template/temp_" & ReportTemplateID & ".html") = False Then
+            MsgBox(My.Resources.Msg28)
+            Exit Sub
+        End If
         ' ".pdf" must appear after the first character of the chosen format. Any other format
         ' produces HTML.
         If outputformat.Text.IndexOf(".pdf") > 0 Then
             process_type = "pdf"
             MyPDF = New PdfDoc(Me.savepath.Text, Me.outputtitle.Text)
-        End If
-
-        If IO.File.Exists(Application.StartupPath & "/template/temp_" & ReportTemplateID & ".html") = False Then
-            MsgBox(My.Resources.Msg28)
-            Exit Sub
+        Else
+            savepath.Text = IO.Path.ChangeExtension(savepath.Text, ".html")
         End If
 
         'This part reads the pre-defined report template file and then begins the output process

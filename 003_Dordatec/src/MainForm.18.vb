@@ -34,10 +34,10 @@ Partial Public Class MainForm
         Dim hit(CurPaperConfig.QueCount) As Integer
         Dim pagewidth(CurPaperConfig.QueCount) As Integer
         Dim content As String = ""
-        Dim mpagepercol As Integer = 0
+        Dim mpagepercol As Integer = Integer.MaxValue
         Dim sp_interval As Integer = 1
 
-        ' mpagepercol stays 0 unless the page-size text is numeric.
+        ' Unless the page-size text is numeric, no page break is made.
         If IsNumeric(Me.PageSize.Text) Then mpagepercol = Me.PageSize.Text
         Dim templatehtml As String = ""
         Dim listtemplate As String = ""
@@ -47,6 +47,7 @@ Partial Public Class MainForm
             ot = "pdf"
             pdfdoc = New PdfDoc(Me.savepath.Text, Me.outputtitle.Text)
         Else
+            savepath.Text = IO.Path.ChangeExtension(savepath.Text, ".html")
             ' Line breaks are stripped first because the dot in the loop_area and info patterns
             ' does not match newlines. Without this, those blocks could not span several template
             ' lines.

@@ -198,6 +198,8 @@ Partial Public Class MainForm
         End If
     End Function
     Public Sub CallSaveScore()
+        ' New weights make the counted scores stale.
+        CurPaperConfig.ScoreCounted = False
         Dim minput As String
         Dim quename As String
         Dim xmlDoc As New XmlDocument()

@@ -264,7 +264,7 @@ Partial Public Class MainForm
         errormodeviewer = Nothing
         viewerscontainer.Panel2.Controls.Clear()
         viewerscontainer.Panel2Collapsed = True
-        SplitContainer1.SplitterDistance = oldpos
+        viewerscontainer.SplitterDistance = oldpos
     End Sub
     Private Sub buildErrorlist_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
         ErrorlistWorker.ReportProgress(0)
@@ -345,7 +345,7 @@ Partial Public Class MainForm
                     ' The crop runs only when this sheet's page image exists. The list entry above
                     ' is written either way.
                     If System.IO.File.Exists(CurPaperConfig.PaperPath & "/image/img_" & oldrowid & "_p" & curPage & ".jpg") Then
-                        targetimg.CutToImg(CInt(coorlist(0)) + offsetx, CInt(coorlist(1)) + offsety, CInt(coorlist(2)) + offsetx, CInt(coorlist(3)) + offsety, CurPaperConfig.PaperPath & "\Image\ErrList\Err_" & oldrowid & "_" & GetQueName(col - 4 - 4) & ".jpg", True)
+                        targetimg.CutToImg(CInt(coorlist(0)) + offsetx, CInt(coorlist(1)) + offsety, CInt(coorlist(2)) + offsetx, CInt(coorlist(3)) + offsety, CurPaperConfig.PaperPath & "/image/ErrList/Err_" & oldrowid & "_" & GetQueName(col - 4 - 4) & ".jpg", True)
                     End If
                 End If
                 Try

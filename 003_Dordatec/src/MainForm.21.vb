@@ -278,7 +278,7 @@ Partial Public Class MainForm
             ElseIf e.KeyCode = Keys.Delete Then
                 delrows()
             End If
-        ElseIf MainTabControl.SelectedIndex = 3 Then
+        ElseIf MainTabControl.SelectedIndex = 4 Then
             If e.Control And e.KeyCode = Keys.S Then
                 CallSaveScore()
             End If
@@ -315,6 +315,15 @@ Partial Public Class MainForm
         DestFile.Write(allBytes, 0, allBytes.Length)
         DestFile.Close()
     End Sub
+    ''' <summary>
+    ''' Where the designer movie is extracted: the internet cache, or the temp folder where the
+    ''' system has no internet cache.
+    ''' </summary>
+    Public Shared Function MovieCacheFolder() As String
+        Dim folder As String = Environment.GetFolderPath(Environment.SpecialFolder.InternetCache)
+        If folder = "" Then folder = IO.Path.GetTempPath()
+        Return folder
+    End Function
     Public Sub GetXMLGender()
         Dim genxmlfile As String = Application.StartupPath & "/genxml.dll", destgenxmlfile As String
 
@@ -342,7 +351,7 @@ Partial Public Class MainForm
 
         ' "d" formats the enum as its number, so CHS writes genxml2.dat. Any language other than
         ' CHT or CHS receives the English block.
-        destgenxmlfile = System.Environment.GetFolderPath(Environment.SpecialFolder.InternetCache) & "/genxml" & UILanguage.ToString("d") & ".dat"
+        destgenxmlfile = MovieCacheFolder() & "/genxml" & UILanguage.ToString("d") & ".dat"
         Dim DestFile As IO.FileStream
         DestFile = IO.File.OpenWrite(destgenxmlfile)
         If UILanguage = Language.CHT Then
@@ -455,6 +464,7 @@ Partial Public Class MainForm
             row.Cells(2).Value = 1
             row.Cells(1).ToolTipText = tmpque.ToString
             row.Tag = tmpque
+            CallSaveScore()
         End If
     End Sub
     Private Sub reportque_DeleteToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles reportque_DeleteToolStripMenuItem2.Click
@@ -468,6 +478,7 @@ Partial Public Class MainForm
         For Each row As DataGridViewRow In l
             reportQue.Rows.Remove(row)
         Next
+        CallSaveScore()
     End Sub
     Private Sub reportQue_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles reportQue.DoubleClick
         reportque_EditToolStripMenuItem_Click(Nothing, Nothing)

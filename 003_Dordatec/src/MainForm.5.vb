@@ -445,6 +445,6 @@ Partial Public Class MainForm
 
     Private Sub MainForm_Disposed(sender As Object, e As System.EventArgs) Handles MyBase.Disposed
         ' File.Delete does not throw when the file is absent.
-        File.Delete(System.Environment.GetFolderPath(System.Environment.SpecialFolder.InternetCache) & "/genxml.dat")
+        File.Delete(MovieCacheFolder() & "/genxml" & UILanguage.ToString("d") & ".dat")
     End Sub
 End Class

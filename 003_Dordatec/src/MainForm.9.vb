@@ -114,9 +114,9 @@ Partial Public Class MainForm
             End If
 
             Me.subtractsample_bt.Image = My.Resources.ok1
-            CurPaperConfig.SubtractSample = False
-            If objXML.SelectNodes("//papaerinfo/subtract").Count = 1 Then
-                If (objXML.SelectNodes("//papaerinfo/subtract").Item(0).InnerText = "false") Then
+            CurPaperConfig.SubtractSample = True
+            If objXML.SelectNodes("//papaerinfo/subtractsample").Count = 1 Then
+                If (objXML.SelectNodes("//papaerinfo/subtractsample").Item(0).InnerText = "false") Then
                     Me.subtractsample_bt.Image = Nothing
                     CurPaperConfig.SubtractSample = False
                 End If

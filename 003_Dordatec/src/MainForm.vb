@@ -119,7 +119,7 @@ Partial Public Class MainForm
     ''' not overlap with use on the UI thread.
     ''' </summary>
     Public mdb As New OleDbConnection
-    Private viewerPath As String
+    Private viewerPath As String = Application.StartupPath & "/viewer.dll"
     Public FontPath As String
     Private IsFirstTimeRun As Boolean
     Private _maxtempimgallow As Integer

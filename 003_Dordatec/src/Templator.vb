@@ -53,7 +53,7 @@ Public Class templator
     Private Sub temp_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Dock = DockStyle.Fill
         ' The designer movie is kept per UI language and is generated when missing.
-        Dim gender As String = Environment.GetFolderPath(Environment.SpecialFolder.InternetCache) & "/genxml" & MainForm.UILanguage.ToString("d") & ".dat"
+        Dim gender As String = MainForm.MovieCacheFolder() & "/genxml" & MainForm.UILanguage.ToString("d") & ".dat"
         If Not IO.File.Exists(gender) Then
             MainForm.GetXMLGender()
         End If
