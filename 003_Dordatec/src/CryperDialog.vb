@@ -54,7 +54,12 @@ Public Class CryperDialog
                 Dim zip As New Compression
                 ' Intermediate files sit beside the folder: C:\x\work is zipped to C:\x\work.dat,
                 ' then encrypted to C:\x\work.enc.
-                zip.ZipDir(PaperPath, PaperPath & ".dat")
+                ' A failed zip leaves the source folder and nothing is encrypted.
+                If zip.ZipDir(PaperPath, PaperPath & ".dat") = "failed" Then
+                    Me.Enabled = True
+                    globalProgress.Visible = False
+                    Exit Sub
+                End If
                 Dim ev As New CryptoProgressCallBack(AddressOf ProgressCallBackEncrypt)
                 Dim ec As New CryptoEndCallBack(AddressOf EndEncrypCallBackEncrypt)
                 Cryper.EncryptFile(PaperPath & ".dat", PaperPath & ".enc", psw1.Text, ev, ec)

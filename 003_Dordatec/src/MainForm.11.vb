@@ -201,7 +201,15 @@ Partial Public Class MainForm
 			End If
 		Next
 
-		generator.WriteContentToPDF(outputtitle.Text, datarowarray, tempArray, savepath.Text)
+		If savepath.Text.ToLower.EndsWith(".xls") Then
+			Dim book As New NPOI.HSSF.UserModel.HSSFWorkbook()
+			generator.WriteContentToExcel(book, datarowarray, tempArray)
+			Using fs As New IO.FileStream(savepath.Text, IO.FileMode.Create)
+				book.Write(fs)
+			End Using
+		Else
+			generator.WriteContentToPDF(outputtitle.Text, datarowarray, tempArray, savepath.Text)
+		End If
 
 		If MsgBox(My.Resources.Msg31, MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then
 			Try

@@ -67,6 +67,14 @@ Partial Public Class MainForm
         ' config.
         Dim reports As Dictionary(Of String, IReportPlugin) = Tools.LoadReports(Application.StartupPath() & "/plugins/reports")
         For Each kvp As KeyValuePair(Of String, IReportPlugin) In reports
+            Select Case UILanguage
+                Case Language.CHT
+                    kvp.Value.Init(Languages.ChineseTriditional)
+                Case Language.CHS
+                    kvp.Value.Init(Languages.ChineseSimplified)
+                Case Else
+                    kvp.Value.Init(Languages.English)
+            End Select
             Dim category As Integer = kvp.Value.GetReportConfig().Category
             Dim li As List(Of IReportPlugin)
             If dic.ContainsKey(category) Then

@@ -111,6 +111,7 @@ Partial Public Class MainForm
 
                         Next
                     Next
+                    LoadReportPlugins()
                     reportlist.ExpandAll()
                     reportlist.SelectedNode = reportlist.Nodes(0).Nodes(0)
                     reportlist.Focus()

@@ -310,6 +310,9 @@ Partial Public Class MainForm
                     Call report_counstructing()
                 Case "3_1"
                     Call Me.Report_3_1()
+                Case Else
+                    ' Plug-in reports have the ids "6_" and their index.
+                    If Me.reportid.Text.StartsWith("6_") Then Call ReportAdpter(Me.reportlist.SelectedNode.Tag)
 
             End Select
         Catch ex As Exception

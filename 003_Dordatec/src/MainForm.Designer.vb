@@ -689,6 +689,7 @@ Partial Public Class MainForm
         Me.GroupBox4.Controls.Add(Me.reportid)
         Me.GroupBox4.Controls.Add(Me.Label8)
         Me.GroupBox4.Controls.Add(Me.temp_description)
+        Me.GroupBox4.Controls.Add(Me.ReportConfigWrapper1)
         resources.ApplyResources(Me.GroupBox4, "GroupBox4")
         Me.GroupBox4.Name = "GroupBox4"
         Me.GroupBox4.TabStop = False
