@@ -212,14 +212,23 @@ Partial Public Class MainForm
     Public MinStartY As Integer
 
     ''' <summary>
-    ''' Declare makes this Shared, so it can be called as MainForm.FindWindow without an instance.
-    ''' Ansi marshalling converts both strings to the system code page, so characters outside it
-    ''' cannot match. Passing Nothing for an argument matches any class or any title. The result is
-    ''' 0 when no top-level window matches.
+    ''' Stands in for user32's FindWindowA, which Mono lacks. A running updater announces its window
+    ''' by writing the loopback port it listens on to the temp folder as "&lt;title&gt;.window";
+    ''' the result is that port, the handle MyMsg.Messaging.PostMessage sends to, or 0 when no
+    ''' window of that title answers. The class name is not used.
     ''' </summary>
-    Public Declare Ansi Function FindWindow Lib "user32" Alias "FindWindowA" ( _
-                    ByVal lpClassName As String, _
-                    ByVal lpWindowName As String) As Integer
+    Public Shared Function FindWindow(ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
+        Dim announced As String = IO.Path.Combine(IO.Path.GetTempPath(), lpWindowName & ".window")
+        If Not File.Exists(announced) Then Return 0
+        Dim port As Integer = CInt(File.ReadAllText(announced))
+        Try
+            Using probe As New Net.Sockets.TcpClient("127.0.0.1", port)
+            End Using
+            Return port
+        Catch ex As Net.Sockets.SocketException
+            Return 0
+        End Try
+    End Function
 
     Private waitingquireCallback As Boolean
     Private tw As New Dordatec.TwainLib.Twain
