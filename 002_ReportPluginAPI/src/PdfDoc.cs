@@ -21,7 +21,8 @@ namespace ReportPluginAPI
         public iTextSharp.text.Font TitleFont;
         public string StartupPath { get; set; }
         public string PaperPath { get; set; }
-        private string FontPath = Environment.SystemDirectory + @"/../Fonts/simhei.TTF";
+        // The program's own report font; the constructor reads it before StartupPath can be set.
+        private string FontPath = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "template/DejaVuSans.ttf");
 
         public iTextSharp.text.Document Doc = new iTextSharp.text.Document();
 
@@ -85,7 +86,7 @@ namespace ReportPluginAPI
             else
             {
                 // Fallback placeholder, scaled 50% against 40% for real answer images.
-                Pic = iTextSharp.text.Image.GetInstance(StartupPath + @"\template\Img\nopic.jpg");
+                Pic = iTextSharp.text.Image.GetInstance(StartupPath + "/template/img/nopic.jpg");
                 Pic.ScalePercent(50f);
             }
 

@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 
 ''' <summary>
 ''' The start-up login, shown when system.mdb holds an account: the user name and password are

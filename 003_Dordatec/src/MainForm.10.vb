@@ -6,7 +6,7 @@ Imports System.Drawing.Imaging
 Imports System.Management
 Imports System.Runtime.InteropServices
 Imports System.Security.Cryptography
-Imports System.Data.OleDb
+Imports OleDb
 Imports Dordatec.PdfReader
 Imports Dordatec.TIFFHelper
 Imports Dordatec.RTF.Rtf

@@ -3,7 +3,7 @@ Imports System.Xml
 Imports System.IO
 Imports iTextSharp.text
 Imports iTextSharp.text.pdf
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Drawing.Imaging
 Imports System.Diagnostics
 Partial Public Class MainForm

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Xml
 Imports System.Text.RegularExpressions
 Imports Microsoft.Win32
-Imports System.Data.OleDb
+Imports OleDb
 Imports ZedGraph
 Imports System.Management
 Imports ICSharpCode.SharpZipLib

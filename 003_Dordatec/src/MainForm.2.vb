@@ -1,5 +1,5 @@
 Imports System.IO
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Management
 Imports System.Runtime.InteropServices
 Imports System.Drawing.Drawing2D
@@ -277,8 +277,9 @@ Partial Public Class MainForm
         Next
         If config.SelectNodes("//setting/reportfontpath").Count > 0 Then
             If Not config.SelectNodes("//setting/reportfontpath").Item(0).InnerText = "" Then
-                If System.IO.File.Exists(config.SelectNodes("//setting/reportfontpath").Item(0).InnerText) Then
-                    FontPath = config.SelectNodes("//setting/reportfontpath").Item(0).InnerText
+                ' A relative path is taken from the program's folder.
+                If System.IO.File.Exists(System.IO.Path.Combine(Application.StartupPath, config.SelectNodes("//setting/reportfontpath").Item(0).InnerText)) Then
+                    FontPath = System.IO.Path.Combine(Application.StartupPath, config.SelectNodes("//setting/reportfontpath").Item(0).InnerText)
                 Else
                     MsgBox(My.Resources.Msg6, MsgBoxStyle.Exclamation)
                 End If

@@ -3,7 +3,7 @@ Imports System.Runtime.InteropServices
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement.ToolBar
 Imports ReportPluginAPI
 Imports System.Xml
-Imports System.Data.OleDb
+Imports OleDb
 Imports Microsoft.VisualBasic.FileIO
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form

@@ -242,8 +242,8 @@ Partial Public Class MainForm
         mydatagrid.AllowUserToDeleteRows = False
         mydatagrid.AutoGenerateColumns = False
 
-        Dim DataReader As System.Data.OleDb.OleDbDataReader
-        Dim Cmd As New System.Data.OleDb.OleDbCommand
+        Dim DataReader As OleDb.OleDbDataReader
+        Dim Cmd As New OleDb.OleDbCommand
 
         Dim ColCount As Integer = mydatagrid.Columns.Count
         Dim RowCount As Integer = mydatagrid.RowCount

@@ -1,5 +1,5 @@
 Imports System.IO
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Text.RegularExpressions
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form

@@ -1,7 +1,7 @@
 #Region "Imports..."
 
 Imports System.IO
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Drawing.Drawing2D
 Imports System.Drawing.Printing
 Imports System.IO.Compression
@@ -37,10 +37,10 @@ Partial Public Class MainForm
             ' Node.Name holds four fields joined by the whole string "[$;$]": page size, preview
             ' image path relative to the startup folder, comma-separated extra values, and report
             ' id. A name with fewer than four fields makes the indexing below throw.
-            If File.Exists(Application.StartupPath + "\" + Split(e.Node.Name, "[$;$]")(1)) Then
-                Me.temp_preview.ImageLocation = Application.StartupPath + "\" + Split(e.Node.Name, "[$;$]")(1)
+            If File.Exists(Application.StartupPath + "/" + Split(e.Node.Name, "[$;$]")(1)) Then
+                Me.temp_preview.ImageLocation = Application.StartupPath + "/" + Split(e.Node.Name, "[$;$]")(1)
             Else
-                Me.temp_preview.ImageLocation = Application.StartupPath + "\template\img\temp0_0.jpg"
+                Me.temp_preview.ImageLocation = Application.StartupPath + "/template/img/temp0_0.jpg"
             End If
 
             If Me.PageSize.Enabled Then

@@ -7,7 +7,7 @@ Imports System
 Imports System.IO
 Imports System.IO.Directory
 Imports System.IO.FileInfo
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Drawing.Printing
 Imports System.Drawing.Imaging
 Imports System.Management

@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.ComponentModel
 Imports System.IO
 Imports Dordatec.Util

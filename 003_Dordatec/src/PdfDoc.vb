@@ -64,7 +64,7 @@ Class PdfDoc
         Else
             ' A missing question image is replaced by the template placeholder, scaled to 50%
             ' instead of 40%.
-            jpg = Image.GetInstance(Application.StartupPath & "\template\Img\nopic.jpg")
+            jpg = Image.GetInstance(Application.StartupPath & "/template/img/nopic.jpg")
             jpg.ScalePercent(50.0F)
         End If
         jpg.Alignment = Element.ALIGN_LEFT
