@@ -300,7 +300,7 @@ Public Class ImageArray
     End Sub
 
     Public Sub EndFilling()
-        Array.Clear(IsMarked, 0, imgWidth * imgHeight)
+        Array.Clear(IsMarked, 0, IsMarked.Length)
     End Sub
 
     Public Function SetNewColor() As Boolean

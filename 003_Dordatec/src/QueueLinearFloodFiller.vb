@@ -91,7 +91,7 @@ Public Class QueueLinearFloodFiller
                 index = CoordsToByteIndex(x, Y1)
 
                 ' fill  the scanlines below if they haven't been processed already
-                If rng.Y < bitmapHeight - 1 AndAlso Not pixelsChecked(startOfset) AndAlso CheckPixel(index) AndAlso Y_1 < SearchBoundary.By AndAlso Y_1 > SearchBoundary.Ty Then
+                If rng.Y < bitmapHeight - 1 AndAlso Not pixelsChecked(startOfset) AndAlso CheckPixel(index) AndAlso Y1 < SearchBoundary.By AndAlso Y1 > SearchBoundary.Ty Then
                     LinearFill(x, Y1)
                 End If
                 startOfset += 1
