@@ -74,6 +74,20 @@ Public Class Ui
         If err IsNot Nothing Then Throw New Exception(err.Message, err)
     End Sub
 
+    ''' <summary>
+    ''' What MainForm_Load does once the licence check has passed (the login form aside): the
+    ''' blank and duplicate words, the language, the paper tree and its info, the settings panel.
+    ''' </summary>
+    Public Shared Sub BehindLicence(ByVal mf As MainForm)
+        mf.dupString = Dordatec.My.Resources.Resources.DupString
+        mf.blankString = Dordatec.My.Resources.Resources.BlankString
+        mf.GetLanguage()
+        mf.loadquelist()
+        mf.ShowPaperInfo("")
+        mf.SettingToggle()
+        mf.Enabled = True
+    End Sub
+
     ''' <summary>Pumps the message loop until done is true or the time runs out.</summary>
     Public Shared Function WaitFor(ByVal done As Func(Of Boolean), Optional ByVal seconds As Integer = 60) As Boolean
         Dim until As Date = Now.AddSeconds(seconds)
