@@ -76,7 +76,6 @@ Partial Class Setting
         Me.TabPage1.Controls.Add(Me.numberofthreadip)
         Me.TabPage1.Controls.Add(Me.Label5)
         Me.TabPage1.Controls.Add(Me.bwcriticalvalueslider)
-        Me.TabPage1.ImageKey = My.Resources.Resources.Text44
         Me.TabPage1.Name = "TabPage1"
         Me.TabPage1.ToolTipText = My.Resources.Resources.Text44
         Me.TabPage1.UseVisualStyleBackColor = True
@@ -139,7 +138,6 @@ Partial Class Setting
         Me.TabPage3.Controls.Add(Me.Button2)
         Me.TabPage3.Controls.Add(Me.Button1)
         Me.TabPage3.Controls.Add(Me.GroupBox1)
-        Me.TabPage3.ImageKey = My.Resources.Resources.Text44
         Me.TabPage3.Name = "TabPage3"
         Me.TabPage3.ToolTipText = My.Resources.Resources.Text44
         Me.TabPage3.UseVisualStyleBackColor = True
