@@ -104,9 +104,9 @@ Public Class Ui
                 Seen.Remove(f)
                 Continue For
             End If
-            If Seen.Contains(f) Then Continue For
+            If Seen.Contains(f) OrElse TypeOf f Is MainForm Then Continue For
             If f.GetType().Name = "MessageBoxForm" Then
-                Seen.Add(f)
+                Mark(f)
                 Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
                 Messages.Add(CStr(f.GetType().GetField("msgbox_text", flags).GetValue(f)))
                 If MessageAnswers.Count > 0 Then
@@ -123,12 +123,24 @@ Public Class Ui
             End If
             For Each h As KeyValuePair(Of Type, Action(Of Form)) In Handlers.ToList()
                 If h.Key.IsInstanceOfType(f) Then
-                    Seen.Add(f)
+                    Mark(f)
                     h.Value.Invoke(f)
                     Exit For
                 End If
             Next
         Next
+    End Sub
+
+    ''' <summary>Marks f answered until it hides, so a form shown again is answered again.</summary>
+    Private Shared Sub Mark(ByVal f As Form)
+        Seen.Add(f)
+        Dim unmark As EventHandler = Nothing
+        unmark = Sub(s, a)
+                     If f.Visible Then Return
+                     Seen.Remove(f)
+                     RemoveHandler f.VisibleChanged, unmark
+                 End Sub
+        AddHandler f.VisibleChanged, unmark
     End Sub
 
     Public Shared Function FreePort() As Integer

@@ -274,6 +274,7 @@ Partial Public Class MainForm
         For quepointer = 0 To rowcount - 1
             total_blank = 0
             total_dup = 0
+            total_wrong = 0
             ' Answer-key rows are skipped and do not advance para_j, so striping, paging and the
             ' [$total] count cover only printed sheets.
             If reportdatalist.Rows(quepointer).Cells("isanswer").Value.ToString <> "1" Then
@@ -464,7 +465,7 @@ Partial Public Class MainForm
         quepointer = 0
         ' Clean sheets are those whose flag stayed True; [$error] is the rest of the printed
         ' count.
-        While quepointer < para_j - 1
+        While quepointer < para_j
             If UniqueStuArray(quepointer) Then perfect += 1
             quepointer += 1
         End While

@@ -378,7 +378,7 @@ Partial Public Class MainForm
             resultoption &= tempinfoStr
         Next
 
-        For datacol = 0 To PageCount - 2 Step 1
+        For datacol = 0 To PageCount - 1 Step 1
             If argneedoutput(datacol) Then perfect += 1
         Next
         outputhtml = Replace(outputhtml, "[$title]", outputtitle.Text)

@@ -172,10 +172,11 @@ Partial Public Class MainForm
         ' other row. TotalValidStudent counts only the rows with no blank or duplicate value in
         ' the checked columns.
         Do Until iRow = TotalStudent
-            iCol = 4
+            ' reportdatalist holds the questions from column 5 on.
+            iCol = 5
             If reportdatalist.Rows(iRow).Cells("isanswer").Value.ToString <> "1" Then
                 IsPass = True
-                Do Until iCol > TotalFields - 1    '循环所有同学的成绩单
+                Do Until iCol > TotalFields + 4    '循环所有同学的成绩单
                     DupOrBlank = (IsBlankValue(reportdatalist.Rows(iRow).Cells(iCol).Value.ToString)) Or (IsDupValue(reportdatalist.Rows(iRow).Cells(iCol).Value.ToString))
                     If DupOrBlank Then
                         IsPass = False

@@ -267,9 +267,11 @@ Partial Public Class MainForm
                             the_answer = reportdatalist.Rows(counti).Cells(Quenames(countj)).Value.ToString                                'User paper select or fill
                             If IsBlankValue(reportdatalist.Rows(counti).Cells(Quenames(countj)).Value.ToString) Then
                                 blank += 1
+                                showquestion(counti) = False
                             End If
                             If IsDupValue(reportdatalist.Rows(counti).Cells(Quenames(countj)).Value.ToString) Then
                                 dup += 1
+                                showquestion(counti) = False
                             End If
                         End If
                         ' iscorrect is cleared after the first candidate, so [$totalscore] is the
@@ -361,9 +363,9 @@ Partial Public Class MainForm
 
         counti = 0
 
-        ' All flags are True, so pc becomes currentBarcode - 1. For example, 5 written candidates
-        ' give pc = 4.
-        While counti <> currentBarcode - 1
+        ' pc counts the written candidates whose flag stayed True, those without a blank or
+        ' duplicate answer.
+        While counti <> currentBarcode
             If showquestion(counti) = True Then
                 pc += 1
             End If

@@ -511,7 +511,8 @@ Partial Public Class MainForm
                                 If QueNeedOutput(tmpstr) Then
                                     j += 1
 
-                                    bytes = System.Text.Encoding.UTF8.GetBytes(reportdatalist.Rows(i - 1).Cells(k).Value.ToString & ",")
+                                    ' Quoted, since a multiple-choice answer holds commas ("A,C").
+                                    bytes = System.Text.Encoding.UTF8.GetBytes("""" & reportdatalist.Rows(i - 1).Cells(k).Value.ToString.Replace("""", """""") & """,")
 
                                     fs.Write(bytes, 0, bytes.Length)
                                     bytes = System.Text.Encoding.UTF8.GetBytes(GetOptionWeight(tmpstr, reportdatalist.Rows(i - 1).Cells(k).Value.ToString) & ",")

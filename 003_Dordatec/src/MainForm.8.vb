@@ -187,9 +187,9 @@ Partial Public Class MainForm
         If Me.input_quescore.Text <> "" And IsNumeric(Me.input_quescore.Text) Then
 
             For i As Integer = 0 To Me.reportQue.RowCount - 1
-                ' Grid row i is matched to structure cell i; image cells are skipped and never get
-                ' a score.
-                If Me.CurPaperConfig.StructureRow.Cell(i).Type <> DataCell.DataType.image Then
+                ' Grid row i is matched to structure cell i; image cells, and the special questions
+                ' listed after the structure cells, are skipped and never get a score.
+                If i < Me.CurPaperConfig.StructureRow.Cell.Length AndAlso Me.CurPaperConfig.StructureRow.Cell(i).Type <> DataCell.DataType.image Then
                     If Boolean.Parse(Me.reportQue.Rows.Item(i).Cells(0).Value.ToString) = True Then
                         Me.reportQue.Rows.Item(i).Cells(2).Value = Me.input_quescore.Text
                     End If
@@ -285,6 +285,9 @@ Partial Public Class MainForm
                     ' 计算客观题分数
                     If Me.CurPaperConfig.ScoreCounted = False Then
                         Call CountScore()
+                        ' Report_1_3 reads the scores from the filter's copy [database], so the
+                        ' filter runs again after the count.
+                        Call dofiltering()
                     End If
                     Call Me.Report_1_3()
 
