@@ -54,6 +54,12 @@ Public Class Ui
     Public Shared Sub Run(ByVal body As Action(Of MainForm))
         Dim err As Exception = Nothing
         Dim t As New Thread(Sub()
+                                ' Mono posts every WindowsFormsSynchronizationContext callback (the
+                                ' BackgroundWorker completions) to one static control, made on the
+                                ' first UI thread: make it on this one.
+                                Dim invoker As New Control()
+                                invoker.CreateControl()
+                                GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, invoker)
                                 Dim timer As New Windows.Forms.Timer With {.Interval = 50}
                                 AddHandler timer.Tick, AddressOf Answer
                                 timer.Start()

@@ -372,7 +372,8 @@ Partial Public Class MainForm
                 End If
             End If
             Me.CurPaperConfig.DataHasChanged = False
-            Call TemplateForm.ShowDialog()
+            ' A saved template changes the grid's columns, so the paper is opened again.
+            If TemplateForm.ShowDialog() = DialogResult.Yes Then loadpaper(CurPaperConfig.PaperPath & "/info.pap")
         Else
             AskToOpenFile()
         End If

@@ -130,7 +130,7 @@ Public Class TemplateConfig
         Private paperpath As String
         Public Loaded As Boolean = False
         ''' <summary>
-        ''' Reads &lt;paperpath&gt;\image\samples\&lt;QueIndex&gt;_&lt;option&gt;.bmp for each
+        ''' Reads &lt;paperpath&gt;/image/samples/&lt;QueIndex&gt;_&lt;option&gt;.bmp for each
         ''' option. Example: question 3, option 1 reads "3_1.bmp". A missing file leaves its slot
         ''' untouched and makes the result False. Loaded becomes True even then, so it means
         ''' "attempted", not "complete".
@@ -138,8 +138,8 @@ Public Class TemplateConfig
         Public Function Load() As Boolean
             Dim fullloaded As Boolean = True
             For j As Integer = 0 To Image.Length - 1
-                If (IO.File.Exists(paperpath & "\image\samples\" & QueIndex & "_" & j & ".bmp")) Then
-                    Image(j) = New ImageArray(paperpath & "\image\samples\" & QueIndex & "_" & j & ".bmp", True)
+                If (IO.File.Exists(paperpath & "/image/samples/" & QueIndex & "_" & j & ".bmp")) Then
+                    Image(j) = New ImageArray(paperpath & "/image/samples/" & QueIndex & "_" & j & ".bmp", True)
                 Else
                     fullloaded = False
                 End If

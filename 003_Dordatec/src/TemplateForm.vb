@@ -2,7 +2,7 @@ Imports System.IO
 
 ''' <summary>
 ''' The template editor: one templator per page of the open paper, each on its own tab. The sample
-''' sheet of a page is chosen here and becomes image\temp_p&lt;n&gt;.jpg. ShowDialog returns Yes
+''' sheet of a page is chosen here and becomes image/temp_p&lt;n&gt;.jpg. ShowDialog returns Yes
 ''' once a page's template was saved.
 ''' </summary>
 Public Class TemplateForm
@@ -15,7 +15,7 @@ Public Class TemplateForm
 
     Friend WithEvents pages As New TabControl With {.Dock = DockStyle.Fill}
     Friend WithEvents samplebt As New ToolStripButton("Choose sample sheet...")
-    Friend WithEvents addpagebt As New ToolStripButton("Add page")
+    Friend WithEvents addpagebt As New ToolStripButton(My.Resources.Template6)
     Friend valuelist As New ListBox With {.Dock = DockStyle.Right, .Width = 120, .IntegralHeight = False}
     Friend WithEvents ofd As New OpenFileDialog With {.Filter = "Images|*.jpg;*.jpeg;*.png;*.bmp;*.gif;*.tif;*.tiff"}
 
@@ -31,17 +31,33 @@ Public Class TemplateForm
         ClientSize = New Size(900, 640)
     End Sub
 
-    Private Sub TemplateForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    ''' <summary>
+    ''' Opens the editor with one page per template of CurPaperConfig (at least one) and returns Yes
+    ''' when a page's template was saved, however the dialog was closed. The pages and their image
+    ''' buffers are released when it closes, since the form itself stays for the next call.
+    ''' </summary>
+    Public Shadows Function ShowDialog() As DialogResult
         TemplateWasSaved = False
+        NeedUniqueCheck = True
         valuelist.Items.Clear()
-        For Each tp As TabPage In pages.TabPages
-            tp.Dispose()
-        Next
-        pages.TabPages.Clear()
         For i As Integer = 1 To Math.Max(CurPaperConfig.TotalTempate, 1)
             AddPage(i)
         Next
-    End Sub
+        Dim result As DialogResult
+        Try
+            result = MyBase.ShowDialog()
+        Finally
+            For Each tp As TabPage In pages.TabPages.Cast(Of TabPage).ToArray()
+                Dim editor As templator = tp.Controls(0)
+                ' Close needs the player, which a page gets once its tab has been shown.
+                If editor.pwebstr IsNot Nothing Then editor.Close()
+                tp.Dispose()
+            Next
+            pages.TabPages.Clear()
+        End Try
+        If TemplateWasSaved Then Return DialogResult.Yes
+        Return result
+    End Function
 
     Private Sub AddPage(ByVal PageID As Integer)
         Dim tp As New TabPage(String.Format(My.Resources.Template5, PageID))
@@ -57,7 +73,7 @@ Public Class TemplateForm
     End Sub
 
     ''' <summary>
-    ''' The chosen image becomes the selected page's sample, image\temp_p&lt;n&gt;.jpg, straightened
+    ''' The chosen image becomes the selected page's sample, image/temp_p&lt;n&gt;.jpg, straightened
     ''' by the page's templator.
     ''' </summary>
     Private Sub samplebt_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles samplebt.Click
@@ -67,15 +83,16 @@ Public Class TemplateForm
 
     Public Sub SetSample(ByVal PageID As Integer, ByVal imagePath As String)
         Dim editor As templator = pages.TabPages(PageID - 1).Controls(0)
-        Dim target As String = CurPaperConfig.PaperPath & "/image/temp_p" & PageID & ".jpg"
         Using source As New Bitmap(imagePath)
-            source.Save(target, Imaging.ImageFormat.Jpeg)
+            source.Save(CurPaperConfig.PaperPath & "/image/temp_p" & PageID & ".jpg", Imaging.ImageFormat.Jpeg)
+            ' From the bitmap in memory: ProcessImage writes the straightened page over that file.
+            editor.ProcessImage(source, True)
         End Using
-        editor.ProcessImage(target, True)
     End Sub
 
     ''' <summary>
-    ''' Keeps info.pap's validpage at the number of pages, from page 1 on, that have a template.
+    ''' Keeps info.pap's validpage, and the page count of the paper that QueAreUnique walks, at the
+    ''' number of pages, from page 1 on, that have a template.
     ''' </summary>
     Public Sub ReCountPage()
         Dim n As Integer = 0
@@ -83,13 +100,10 @@ Public Class TemplateForm
             n += 1
         Loop
         MainForm.EditInfoData(CurPaperConfig.PaperPath, "validpage", n.ToString)
+        CurPaperConfig.InitTemplate(n)
     End Sub
 
     Public Sub AddValueNode(ByVal value As String)
         If Not valuelist.Items.Contains(value) Then valuelist.Items.Add(value)
-    End Sub
-
-    Private Sub TemplateForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
-        If TemplateWasSaved Then Me.DialogResult = DialogResult.Yes
     End Sub
 End Class

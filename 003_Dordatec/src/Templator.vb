@@ -83,7 +83,7 @@ Public Class templator
             Try
                 ' If the image cannot be loaded, the error is swallowed and Imgdata and ImgP stay
                 ' unset.
-                Imgdata = New ImageArray(New Bitmap(CurPaperConfig.PaperPath & "\image\" & "temp_p" & MyPageID & ".jpg"), True)
+                Imgdata = New ImageArray(New Bitmap(CurPaperConfig.PaperPath & "/image/" & "temp_p" & MyPageID & ".jpg"), True)
                 ImgP = New ImgProcese(Imgdata)
                 ImgP.CurLineStyle = CurPaperConfig.CurLineStyle
             Catch ex As Exception
@@ -104,7 +104,7 @@ Public Class templator
                     Try
                         ' Samples are cut from the template just written to disk, so this must
                         ' follow the write; a failure here does not stop the save from finishing.
-                        GetSamples(CurPaperConfig.PaperPath & "/" & "template_p" & MyPageID & ".tmp", CurPaperConfig.PaperPath & "\image\" & "temp_p" & MyPageID & ".jpg")
+                        GetSamples(CurPaperConfig.PaperPath & "/" & "template_p" & MyPageID & ".tmp", CurPaperConfig.PaperPath & "/image/" & "temp_p" & MyPageID & ".jpg")
                     Catch ex As Exception
 
                     End Try
@@ -196,8 +196,8 @@ Public Class templator
     End Function
 
     Public Sub ReFindLine()
-        If IO.File.Exists(CurPaperConfig.PaperPath & "\image\" & "temp_p" & MyPageID & ".jpg") Then
-            ProcessImage(CurPaperConfig.PaperPath & "\image\" & "temp_p" & MyPageID & ".jpg", False)
+        If IO.File.Exists(CurPaperConfig.PaperPath & "/image/" & "temp_p" & MyPageID & ".jpg") Then
+            ProcessImage(CurPaperConfig.PaperPath & "/image/" & "temp_p" & MyPageID & ".jpg", False)
         End If
     End Sub
 
@@ -244,7 +244,7 @@ Public Class templator
                     ' Areas with Tx of 0 or less are not saved. choiceIndex still advances, so
                     ' file names keep box positions.
                     If area.Tx > 0 Then
-                        ImgP.CutTo1BitMap(area.Tx, area.Ty, area.Bx, area.By).Save(CurPaperConfig.PaperPath & "\image\samples\" & currentQue & "_" & choiceIndex & ".bmp")
+                        ImgP.CutTo1BitMap(area.Tx, area.Ty, area.Bx, area.By).Save(CurPaperConfig.PaperPath & "/image/samples/" & currentQue & "_" & choiceIndex & ".bmp")
                     End If
 
                     choiceIndex += 1
@@ -296,7 +296,7 @@ Public Class templator
                 ' The thumbnail is 300 wide with the aspect ratio kept. 2000x3000 gives 300x450.
                 ' It is made for page 1 only.
                 Dim thumb As Bitmap = New Bitmap(Imgdata.img.GetThumbnailImage(300, 300 * (Imgdata.imgHeight / Imgdata.imgWidth), Nothing, Nothing))
-                thumb.Save(CurPaperConfig.PaperPath & "\image\" & "temp_sn.jpg")
+                thumb.Save(CurPaperConfig.PaperPath & "/image/" & "temp_sn.jpg")
                 thumb.Dispose()
             End If
         Catch ex As Exception
@@ -306,7 +306,7 @@ Public Class templator
             Try
                 Imgdata.UnlockImg(True)
                 Dim orgimgl As New Bitmap(Imgdata.img)
-                orgimgl.Save(CurPaperConfig.PaperPath & "\image\" & "temp_p" & MyPageID & ".jpg", Imaging.ImageFormat.Jpeg)
+                orgimgl.Save(CurPaperConfig.PaperPath & "/image/" & "temp_p" & MyPageID & ".jpg", Imaging.ImageFormat.Jpeg)
                 orgimgl.Dispose()
 
             Catch ex As Exception
@@ -336,7 +336,7 @@ Public Class templator
         CurTemplateConfig.RotationArea = New Block(list(0), list(1), list(2), list(3))
         ' needsave True overwrites temp_p<id>.jpg with the straightened image, so later steps read
         ' the corrected scan.
-        ProcessImage(CurPaperConfig.PaperPath & "\image\" & "temp_p" & MyPageID & ".jpg", True)
+        ProcessImage(CurPaperConfig.PaperPath & "/image/" & "temp_p" & MyPageID & ".jpg", True)
 
 
     End Function
