@@ -321,7 +321,7 @@ Public Class DataCapture
                         Dim bitmp2Read As Bitmap = ImgP.CutTo1BitMap(BarArear(0), BarArear(1), BarArear(2), BarArear(3))
                         Dim guid As Guid = Guid.NewGuid
                         Dim tmpstr As String = guid.ToString
-                        bitmp2Read.Save(System.IO.Directory.GetCurrentDirectory & "\Tesseract\" & tmpstr & ".bmp", ImageFormat.Bmp)
+                        bitmp2Read.Save(System.IO.Directory.GetCurrentDirectory & "/Tesseract/" & tmpstr & ".bmp", ImageFormat.Bmp)
 
                         Dim p As New Process
 

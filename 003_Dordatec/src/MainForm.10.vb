@@ -294,7 +294,7 @@ Partial Public Class MainForm
             Dim curpicfile As String = e.FullPath.ToLower
             If curpicfile.EndsWith("pdf") Then
                 Dim p As New PDF_ImgExtraction
-                Dim tifffiles As List(Of String) = p.ExtractImage(curpicfile)
+                Dim tifffiles As List(Of String) = p.ExtractImage(e.FullPath)
                 For Each tif As String In tifffiles
                     ' Watcher events arrive off the UI thread, so items are added through Invoke.
                     Me.Invoke(New AddPicItemDelegate(AddressOf AutoAddPicItem), New FileInfo(tif))
@@ -302,7 +302,7 @@ Partial Public Class MainForm
                 Exit Sub
             ElseIf curpicfile.EndsWith("tif") Or curpicfile.EndsWith("tiff") Then
                 Dim p As New TIF_ImgExtraction
-                Dim tifffiles As List(Of String) = p.ExtractImage(curpicfile)
+                Dim tifffiles As List(Of String) = p.ExtractImage(e.FullPath)
                 For Each tif As String In tifffiles
                     Me.Invoke(New AddPicItemDelegate(AddressOf AutoAddPicItem), New FileInfo(tif))
                 Next

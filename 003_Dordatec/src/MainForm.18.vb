@@ -501,8 +501,8 @@ Partial Public Class MainForm
         Dim path As String = ""
         Dim path1 As String = ""
         CurRowIndex = rowindex
-        path1 = CurPaperConfig.PaperPath & "\image\img_" & mydatagrid.Rows(CurRowIndex).Cells(0).Value.ToString & "_p" & ScanningPageID & ".jpg"
-        path = CurPaperConfig.PaperPath & "\image\img_" & mydatagrid.Rows(CurRowIndex).Cells(0).Value.ToString & "_p" & ScanningPageID & ".jpg"
+        path1 = CurPaperConfig.PaperPath & "/image/img_" & mydatagrid.Rows(CurRowIndex).Cells(0).Value.ToString & "_p" & ScanningPageID & ".jpg"
+        path = CurPaperConfig.PaperPath & "/image/img_" & mydatagrid.Rows(CurRowIndex).Cells(0).Value.ToString & "_p" & ScanningPageID & ".jpg"
 
         ' The black-conversion flag is held only for this reread and cleared afterwards, even when
         ' the image file does not exist.
