@@ -107,6 +107,8 @@ Public Class CryperDialog
         End Try
 
         MainForm.loadquelist("")
+        ' Mono closes no disabled form.
+        Me.Enabled = True
         Me.Close()
     End Sub
     Public Sub EndDecrypCallBackEncrypt()
@@ -119,6 +121,7 @@ Public Class CryperDialog
         File.Delete(PaperPath & "\" & Filename & ".enc")
 
         MainForm.loadquelist("")
+        Me.Enabled = True
         Me.Close()
     End Sub
 

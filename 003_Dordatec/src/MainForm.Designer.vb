@@ -2100,6 +2100,7 @@ Partial Public Class MainForm
         resources.ApplyResources(Me.paperpreview, "paperpreview")
         Me.paperpreview.Name = "paperpreview"
         Me.paperpreview.TabStop = False
+        Me.paperpreview.WaitOnLoad = True
         '
         'PictureBox1
         '

@@ -68,10 +68,9 @@ Public Class Setting
         cmd.Connection = acc
         cmd.CommandText = "select * from [SS_Account]"
         reader = cmd.ExecuteReader
-        If Not reader.Read Then
-            Button1.Enabled = False
-            opsw.Enabled = False
-        End If
+        ' The dialog is shown again after a password was set or removed: follow the account each time.
+        Button1.Enabled = reader.Read
+        opsw.Enabled = Button1.Enabled
         reader.Close()
         bwcriticalvalueslider.Value = MainForm.BWCriticalValue
         numberofthreadip.Value = MainForm.MaxTempImgAllow
