@@ -5,31 +5,11 @@ Imports OleDb
 ''' checked as MD5 against SS_Account. Success enables the main form; Cancel ends the program.
 ''' </summary>
 Public Class LoginForm1
-    Inherits System.Windows.Forms.Form
-
-    Friend WithEvents UsernameTextBox As New TextBox
-    Friend WithEvents PasswordTextBox As New TextBox With {.UseSystemPasswordChar = True}
-    Friend WithEvents OK As New Button With {.Text = "OK"}
-    Friend WithEvents Cancel As New Button With {.Text = "Cancel"}
+    Inherits AccountDialog
 
     Public Sub New()
-        Dim unLabel As New Label With {.Text = "User name", .AutoSize = True}
-        Dim pswLabel As New Label With {.Text = "Password", .AutoSize = True}
-        unLabel.Location = New Point(12, 15)
-        UsernameTextBox.SetBounds(100, 12, 180, 22)
-        pswLabel.Location = New Point(12, 47)
-        PasswordTextBox.SetBounds(100, 44, 180, 22)
-        OK.SetBounds(124, 80, 75, 26)
-        Cancel.SetBounds(205, 80, 75, 26)
-        Controls.AddRange(New Control() {unLabel, UsernameTextBox, pswLabel, PasswordTextBox, OK, Cancel})
-        AcceptButton = OK
-        CancelButton = Cancel
         Text = "Login"
-        FormBorderStyle = Windows.Forms.FormBorderStyle.FixedDialog
-        MaximizeBox = False
-        MinimizeBox = False
         StartPosition = FormStartPosition.CenterScreen
-        ClientSize = New Size(294, 118)
     End Sub
 
     ''' <summary>True when the name and password match the account in system.mdb.</summary>

@@ -564,7 +564,12 @@ Partial Public Class MainForm
         If curpath_lb.Tag Is Nothing Then Exit Sub
         Dim path As String = curpath_lb.Tag.ToString
         If Directory.Exists(path) Then
-            Process.Start(path)
+            ' Where no file manager opens the folder, the reason is shown, as the exports do.
+            Try
+                Process.Start(path)
+            Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            End Try
         End If
     End Sub
 
