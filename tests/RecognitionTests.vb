@@ -134,6 +134,22 @@ Public Class RecognitionTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub ASheetMeetingAStopConditionPausesTheReading()
+        Ui.Fresh()
+        Ui.Run(Sub(mf)
+                   Open(mf)
+                   mf.condition_que.SelectedIndex = 1
+                   mf.condition_logic.Text = Dordatec.My.Resources.Resources.Spe7
+                   mf.condition_value.Text = "C"
+                   mf.Condtion_event.SelectedIndex = 0
+                   Press(mf.add_cdt_b)
+                   Load(mf, Saved(Sheets.Sheet(True), "marked.jpg"))
+                   Answers(mf, 1, 0)
+                   Assert.Contains(Dordatec.My.Resources.Resources.Msg2, Ui.Messages)
+               End Sub)
+    End Sub
+
     ''' <summary>An uncompressed RGB TIFF file holding pages, one frame each.</summary>
     Private Shared Function Tiff(ByVal ParamArray pages() As Bitmap) As Byte()
         Dim ms As New MemoryStream()

@@ -142,9 +142,9 @@ Partial Public Class MainForm
                         End If
                     Catch ex As Exception
                     End Try
-                    ' "\." is treated as the path produced for a template with no configured
-                    ' folder.
-                    If imagepath = "\." Then
+                    ' GetRealString gives "" for a template whose naming lacks a folder or a file
+                    ' name.
+                    If imagepath = "" Then
                         ImageIndexingLogging("ID:" & mydatagrid.Rows(i).Cells(0).Value.ToString & ", Page: " & j + 1 & ",Empty config.Image skipped", _
                                              New Font("Arial", 9, FontStyle.Bold, GraphicsUnit.Point), _
                                              Color.Gray)

@@ -406,6 +406,13 @@ Partial Public Class MainForm
 
 
         readresult.Visible = True
+        ' The stop conditions are checked on each sheet read; one whose event is a pause asks
+        ' whether to go on.
+        If EventTable IsNot Nothing Then
+            For Each dc As DataCell In datarow.Cell
+                If DoEventFiltering(mydatagrid.Columns(dc.Title).HeaderText, If(dc.IsBlank, blankString, If(dc.IsDuplicate, dupString, dc.Data)), 0) = 1 Then datarow.HasPaused = True
+            Next
+        End If
         If datarow.HasPaused Then
             If MsgBox(My.Resources.Msg2, MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 datarow.HasPaused = False

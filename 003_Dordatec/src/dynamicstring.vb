@@ -230,7 +230,7 @@ Public Class DynamicString
         End If
         Dim strings() As String = Split(str, "|")
         Dim temp As Integer = 1
-        For Each i As String In Split(strings(0), "*")
+        For Each i As String In strings(0).Split({"*"c}, StringSplitOptions.RemoveEmptyEntries)
             AddItem(i)
             ObjList.Last.Value.Top = DirectoryPanel.Top + 1
             ' A 1 px step per token keeps the directory labels in saved order after sorting.
@@ -240,7 +240,7 @@ Public Class DynamicString
         If strings.Length > 1 Then
             temp = 1
             ' All filename labels share one Left, so the stable sort keeps them in saved order.
-            For Each i As String In Split(strings(1), "*")
+            For Each i As String In strings(1).Split({"*"c}, StringSplitOptions.RemoveEmptyEntries)
                 AddItem(i)
                 ObjList.Last.Value.Top = FilenamePanel.Top + 1
                 ObjList.Last.Value.Left = FilenamePanel.Left
