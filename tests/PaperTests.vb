@@ -42,7 +42,8 @@ Friend Module PaperFiles
         Raise(mf.MainTabControl, "OnSelectedIndexChanged", EventArgs.Empty)
     End Sub
 
-    Sub Press(ByVal button As Control)
+    ''' <summary>Clicks a control or tool item of the form, which is not shown (PerformClick needs it shown).</summary>
+    Sub Press(ByVal button As Object)
         Raise(button, "OnClick", EventArgs.Empty)
     End Sub
 
@@ -50,7 +51,7 @@ Friend Module PaperFiles
     ''' Raises a control's event through its On method: under Mono a control whose form is not shown
     ''' has no window, and raises no Click, AfterSelect or SelectedIndexChanged of its own.
     ''' </summary>
-    Sub Raise(ByVal control As Control, ByVal method As String, ByVal e As EventArgs)
+    Sub Raise(ByVal control As Object, ByVal method As String, ByVal e As EventArgs)
         control.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {e})
     End Sub
 End Module

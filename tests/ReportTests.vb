@@ -85,14 +85,9 @@ Friend Module ReadPaper
         mf.outputformat.SelectedIndex = format
         mf.savepath.Text = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ext)
         Ui.MessageAnswers.Enqueue(DialogResult.Cancel)
-        ClickOn(mf.Buttondone)
+        Press(mf.Buttondone)
         Return mf.savepath.Text
     End Function
-
-    ''' <summary>Clicks a control or tool item of the form, which is not shown (PerformClick needs it shown).</summary>
-    Friend Sub ClickOn(ByVal c As Object)
-        c.GetType().GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-    End Sub
 
     Friend Function PdfText(ByVal file As String) As String
         Using doc = UglyToad.PdfPig.PdfDocument.Open(file)
@@ -139,7 +134,7 @@ Public Class ReportTests
                    Assert.Equal("Q1=1 Q2=2 Q3=1 Pic=IMAGE Both=1", Scores(mf))
                    mf.reportQue.Rows(0).Cells(0).Value = False
                    mf.input_quescore.Text = "3"
-                   ReadPaper.ClickOn(mf.setquevaluebt)
+                   Press(mf.setquevaluebt)
                    ' Ctrl+S on the score tab.
                    GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
                        Invoke(mf.MainTabControl, {New KeyEventArgs(Keys.Control Or Keys.S)})
@@ -166,14 +161,14 @@ Public Class ReportTests
                                                    f.specquetypeip.SelectedIndex = shown
                                                    f.savebt.PerformClick()
                                                End Sub)
-                   ReadPaper.ClickOn(mf.addspecquebt)
+                   Press(mf.addspecquebt)
                    Assert.Contains("<que_Diff><action>1</action><children>Q1,Q3,</children></que_Diff>", SavedScores())
                    ' A new dialog for the edit, since the test answers each form once.
                    Dordatec.My.MyProject.Forms.AddSpecQue.Dispose()
                    mf.reportQue.Rows(5).Selected = True
-                   ReadPaper.ClickOn(mf.reportque_EditToolStripMenuItem)
+                   Press(mf.reportque_EditToolStripMenuItem)
                    Assert.Contains("<que_Diff><action>2</action><children>Q1,Q3,</children></que_Diff>", SavedScores())
-                   ReadPaper.ClickOn(mf.reportque_DeleteToolStripMenuItem2)
+                   Press(mf.reportque_DeleteToolStripMenuItem2)
                    Assert.DoesNotContain("Diff", SavedScores())
                    Assert.Equal(2, shown)
                End Sub)
@@ -197,17 +192,17 @@ Public Class ReportTests
                    Assert.Equal("1,2,3,4,5", String.Join(",", mf.sqlinput3.Items.Cast(Of Object)))
                    mf.sqlinput2.SelectedItem = ">"
                    mf.sqlinput3.Text = "3"
-                   ReadPaper.ClickOn(mf.Button17)
-                   ReadPaper.ClickOn(mf.Button18)
+                   Press(mf.Button17)
+                   Press(mf.Button18)
                    Assert.Equal("4,5", ids())
-                   ReadPaper.ClickOn(mf.Button19)
+                   Press(mf.Button19)
                    mf.sql.Text = "Select * from [database] where [Q3] like '%C%'"
-                   ReadPaper.ClickOn(mf.Button18)
+                   Press(mf.Button18)
                    Assert.Equal("2,3", ids())
                    mf.sortordergrid.Rows.Add()
                    mf.sortordergrid.Rows(0).Cells(1).Value = "ID"
                    mf.sortordergrid.Rows(0).Cells(2).Value = "↓"
-                   ReadPaper.ClickOn(mf.Button18)
+                   Press(mf.Button18)
                    Assert.Equal("3,2", ids())
                End Sub)
     End Sub
