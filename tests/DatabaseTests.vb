@@ -76,6 +76,18 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
+    Public Sub RebuildWithNoPaperOpenAsksForOne()
+        Ui.Fresh()
+        Ui.Run(Sub(mf)
+                   Ui.BehindLicence(mf)
+                   ' Were the rebuild to ask its question, Cancel keeps it from touching any file.
+                   Ui.MessageAnswers.Enqueue(DialogResult.Cancel)
+                   mf.RemoveDataToolStripMenuItem.PerformClick()
+                   Assert.Equal({Res.Msg7}, Ui.Messages)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub FilterKeepsTheRowsOfTheBuiltCondition()
         Ui.Fresh()
         Ui.Run(Sub(mf)

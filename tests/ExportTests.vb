@@ -50,6 +50,17 @@ Public Class ExportTests
     End Sub
 
     <Fact>
+    Public Sub Report13TakesTheMiddleScoreOfAnOddCountAsTheMedian()
+        Ui.Fresh()
+        Ui.Run(Sub(mf)
+                   ' A fifth sheet scoring 0: scores 0, 1, 2, 2, 5.
+                   ReadPaper.OpenPaper(mf, {"6", "0", "C", "A", "B"})
+                   Dim text As String = File.ReadAllText(ReadPaper.ExportReport(mf, "1_3", AsHtml, ".html"))
+                   Assert.Contains("<tr><td>2</td><td>2</td><td>2</td><td>0</td><td>2</td>", text)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Report14GivesEachAnswersScoreWithTheSpecialQuestionAndOffersNoXls()
         WithPaper(Sub(mf)
                       Dim text As String = ReadPaper.PdfText(ReadPaper.ExportReport(mf, "1_4", AsPdf, ".pdf"))
@@ -108,6 +119,16 @@ Public Class ExportTests
                       Dim report As String = File.ReadAllText(ReadPaper.ExportAs(mf, AsHtml, ".html"))
                       Assert.Equal({"2", "3", "4", "5"}, System.Text.RegularExpressions.Regex.Matches(report, "/image/QueImg/sheet_(\d)_AbsID_P_1_pic4\.gif").
                                    Cast(Of System.Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value))
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Report31PdfKeepsTheImagesOfAnIncompleteLastRow()
+        WithPaper(Sub(mf)
+                      ' Four sheets in rows of three images.
+                      Using doc = UglyToad.PdfPig.PdfDocument.Open(ReadPaper.ExportReport(mf, "3_1", AsPdf, ".pdf"))
+                          Assert.Equal(4, doc.GetPages().Sum(Function(p) p.GetImages().Count()))
+                      End Using
                   End Sub)
     End Sub
 

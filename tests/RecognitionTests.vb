@@ -93,7 +93,7 @@ Public Class RecognitionTests
     End Function
 
     ''' <summary>Picks files in the program's open-file dialog and reads them, as ToolStripButton14 does.</summary>
-    Private Shared Sub Load(ByVal mf As MainForm, ByVal ParamArray files() As String)
+    Friend Shared Sub Load(ByVal mf As MainForm, ByVal ParamArray files() As String)
         Ui.WhenShown(Of Form)(Sub(f)
                                   Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
                                   GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(mf.ofd1).Text = String.Join(" ", files.Select(Function(x) """" & x & """"))
@@ -110,6 +110,22 @@ Public Class RecognitionTests
                    Load(mf, Saved(Sheets.Sheet(True), "marked.jpg"))
                    Assert.Equal({"C", "A,C", "32", "12", "42"}, Answers(mf, 1, 0))
                    Assert.True(File.Exists(Path.Combine(dir, "image", "img_1_p1.jpg")))
+                   Assert.Single(Directory.GetFiles(Path.Combine(dir, "image", "QueImg"), "sheet_1_*.gif"))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheShownGridPaintsASheetWithAnImageQuestion()
+        Ui.Fresh()
+        Ui.Run(Sub(mf)
+                   Ui.Show(mf)
+                   Dim dir As String = Open(mf)
+                   Load(mf, Saved(Sheets.Sheet(True), "marked.jpg"))
+                   Assert.Equal({"C", "A,C", "32", "12", "42"}, Answers(mf, 1, 0))
+                   Assert.IsAssignableFrom(Of Image)(mf.mydatagrid.Rows(0).Cells(7).Value)
+                   Using bmp As New Bitmap(mf.mydatagrid.Width, mf.mydatagrid.Height)
+                       mf.mydatagrid.DrawToBitmap(bmp, New Rectangle(Point.Empty, bmp.Size))
+                   End Using
                    Assert.Single(Directory.GetFiles(Path.Combine(dir, "image", "QueImg"), "sheet_1_*.gif"))
                End Sub)
     End Sub

@@ -23,8 +23,8 @@ Friend Module ReadPaper
             "<tx>0</tx><ty>0</ty><bx>10</bx><by>10</by></box>"
     End Function
 
-    ''' <summary>Writes the paper under the program's questionaire folder and returns its info.pap.</summary>
-    Friend Function WritePaper() As String
+    ''' <summary>Writes the paper, with more sheets if given, under the program's questionaire folder and returns its info.pap.</summary>
+    Friend Function WritePaper(ByVal ParamArray more As String()()) As String
         Dim folder As String = Path.Combine(Ui.Startup, "questionaire", "2026_1", "Exam")
         Directory.CreateDirectory(Path.Combine(folder, "image"))
         File.WriteAllText(Path.Combine(folder, "template_p1.tmp"), "<itemlist><totalitem>4</totalitem><pointer><x>10</x><y>10</y></pointer>" &
@@ -39,7 +39,7 @@ Friend Module ReadPaper
             con.Open()
             Call New OleDbCommand("ALTER TABLE [data]  ADD [ID] varchar ,[start_x] varchar ,[start_y] varchar ,[isanswer] varchar ," &
                 "[AbsID_P_1_cho1] varchar ,[AbsID_P_1_cho2] varchar ,[AbsID_P_1_cho3] varchar ,[AbsID_P_1_pic4] varchar ,[score] number,[rank] number """, con).ExecuteNonQuery()
-            For Each r As String() In Rows
+            For Each r As String() In Rows.Concat(more)
                 Dim cmd As New OleDbCommand("Insert into [data] ([ID],[start_x],[start_y],[isanswer],[AbsID_P_1_cho1],[AbsID_P_1_cho2],[AbsID_P_1_cho3],[AbsID_P_1_pic4],[score]) values (?,'0','0',?,?,?,?,'#IMAGE#',0)", con)
                 For Each v As String In r
                     cmd.Parameters.AddWithValue("?", v)
@@ -51,8 +51,8 @@ Friend Module ReadPaper
     End Function
 
     ''' <summary>Starts behind the licence with the paper written and opened.</summary>
-    Friend Sub OpenPaper(ByVal mf As MainForm)
-        Dim pap As String = WritePaper()
+    Friend Sub OpenPaper(ByVal mf As MainForm, ByVal ParamArray more As String()())
+        Dim pap As String = WritePaper(more)
         Ui.BehindLicence(mf)
         ' The tabs' handlers run on SelectedIndexChanged, which needs the control's handle.
         Dim handle As IntPtr = mf.MainTabControl.Handle
@@ -204,6 +204,37 @@ Public Class ReportTests
                    mf.sortordergrid.Rows(0).Cells(2).Value = "↓"
                    Press(mf.Button18)
                    Assert.Equal("3,2", ids())
+                   ' The sort row takes the place of the query's own ORDER BY clause.
+                   mf.sql.Text = "Select * from [database] where [Q3] like '%C%' order by [Q2] asc, [ID] desc"
+                   mf.sortordergrid.Rows(0).Cells(2).Value = "↑"
+                   Press(mf.Button18)
+                   Assert.Equal("2,3", ids())
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheFirstSortRowOnTheShownWindowPaintsAndSorts()
+        Ui.Fresh()
+        Ui.Run(Sub(mf)
+                   Ui.Show(mf)
+                   ReadPaper.OpenPaper(mf)
+                   mf.MainTabControl.SelectTab(5)
+                   Dim g As DataGridView = mf.sortordergrid
+                   g.Focus()
+                   ' Picked in the row's drop-downs, as a person does.
+                   For Each pick In {Tuple.Create(1, "ID"), Tuple.Create(2, "↓")}
+                       g.CurrentCell = g.Rows(0).Cells(pick.Item1)
+                       g.BeginEdit(True)
+                       CType(g.EditingControl, ComboBox).SelectedItem = pick.Item2
+                   Next
+                   For Each grid As DataGridView In {g, mf.additionalvalue}
+                       Using bmp As New Bitmap(grid.Width, grid.Height)
+                           grid.DrawToBitmap(bmp, New Rectangle(Point.Empty, bmp.Size))
+                       End Using
+                   Next
+                   mf.MainTabControl.SelectTab(4)
+                   Press(mf.Button18)
+                   Assert.Equal({"5", "4", "3", "2"}, mf.reportdatalist.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("ID").Value.ToString))
                End Sub)
     End Sub
 End Class

@@ -119,6 +119,44 @@ Public Class ReviewTests
     End Sub
 
     <Fact>
+    Public Sub ASheetReadIntoAPaperOpenedOnTheShownWindowTakesTheNextID()
+        Ui.Fresh()
+        Ui.Run(Sub(mf)
+                   Ui.Show(mf)
+                   ReviewPaper.Open(mf)
+                   Assert.Equal("2/3", mf.ErrorRowDisplay.Text)
+                   Dim old As Byte() = File.ReadAllBytes(Path.Combine(Dir, "image", "img_3_p1.jpg"))
+                   RecognitionTests.Load(mf, RecognitionTests.Saved(Marked("B", "C"), "new.jpg"))
+                   Assert.True(Ui.WaitFor(Function() mf.mydatagrid.RowCount > 4 AndAlso mf.WorkerList.Count = 0))
+                   Assert.Equal({"1", "2", "3", "4"}, mf.mydatagrid.Rows.Cast(Of DataGridViewRow).Take(4).Select(Function(r) r.Cells(0).Value.ToString))
+                   Assert.Equal(old, File.ReadAllBytes(Path.Combine(Dir, "image", "img_3_p1.jpg")))
+                   Assert.True(File.Exists(Path.Combine(Dir, "image", "img_4_p1.jpg")))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ShowErrorRowsKeepsARowWhoseOnlyErrorIsInTheFirstQuestion()
+        Ui.Fresh()
+        Ui.Run(Sub(mf)
+                   ReviewPaper.Open(mf)
+                   mf.ShowErrorRowToolStripMenuItem.PerformClick()
+                   Assert.Equal({False, True, True}, mf.mydatagrid.Rows.Cast(Of DataGridViewRow).Take(3).Select(Function(r) r.Visible))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ThePlayModeMenuTicksTheModeChosen()
+        Ui.Fresh()
+        Ui.Run(Sub(mf)
+                   ReviewPaper.Open(mf)
+                   mf.ShowWholePaperToolStripMenuItem.PerformClick()
+                   Assert.Equal({True, False}, {mf.ShowWholePaperToolStripMenuItem.Image IsNot Nothing, mf.ShowErrorsOnlyToolStripMenuItem.Image IsNot Nothing})
+                   mf.ShowErrorsOnlyToolStripMenuItem.PerformClick()
+                   Assert.Equal({False, True}, {mf.ShowWholePaperToolStripMenuItem.Image IsNot Nothing, mf.ShowErrorsOnlyToolStripMenuItem.Image IsNot Nothing})
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ViewerShowsTheCellAndItsCommandsEditTheGrid()
         Ui.Fresh()
         Ui.Run(Sub(mf)

@@ -94,6 +94,13 @@ Public Class Ui
         mf.Enabled = True
     End Sub
 
+    ''' <summary>Shows the main window without its Load handler, where the licence check stays in force.</summary>
+    Public Shared Sub Show(ByVal mf As MainForm)
+        Dim load As MethodInfo = GetType(MainForm).GetMethod("MainForm_Load", BindingFlags.NonPublic Or BindingFlags.Instance)
+        GetType(Form).GetEvent("Load").RemoveEventHandler(mf, [Delegate].CreateDelegate(GetType(EventHandler), mf, load))
+        mf.Show()
+    End Sub
+
     ''' <summary>Pumps the message loop until done is true or the time runs out.</summary>
     Public Shared Function WaitFor(ByVal done As Func(Of Boolean), Optional ByVal seconds As Integer = 60) As Boolean
         Dim until As Date = Now.AddSeconds(seconds)

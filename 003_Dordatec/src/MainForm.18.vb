@@ -153,6 +153,8 @@ Partial Public Class MainForm
                 Next
 
                 If ot = "pdf" Then
+                    ' The library drops an incomplete last row, so it is filled up first.
+                    img_pdf.CompleteRow()
                     pdfdoc.Add(img_pdf)
                     pdfdoc.Add(New Paragraph(" "))
                     If queout Mod mpagepercol = 0 And queout > 0 And queout < CurPaperConfig.QueCount Then
@@ -463,7 +465,8 @@ Partial Public Class MainForm
         Else
 
 
-            me1 = (score(meRecLen - 1))
+            ' An odd count has its median in the middle, e.g. index 2 of 5 scores.
+            me1 = If(max Mod 2 = 1, score(max \ 2), score(meRecLen - 1))
 
             q1 = score(queRecLen - 1)
 

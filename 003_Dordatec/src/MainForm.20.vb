@@ -136,8 +136,8 @@ Partial Public Class MainForm
 
 #Region "Provide Switch Errormode and normal mode"
     Sub ShowErrorMode(ByVal n As Integer)
-        Me.ShowErrorsOnlyToolStripMenuItem.Image = My.Resources.ok1
-        Me.ShowWholePaperToolStripMenuItem.Image = Nothing
+        Me.ShowErrorsOnlyToolStripMenuItem.Image = If(n = PLAYERMODE.ERROR, My.Resources.ok1, Nothing)
+        Me.ShowWholePaperToolStripMenuItem.Image = If(n = PLAYERMODE.ALL, My.Resources.ok1, Nothing)
         ' The splitter is kept at least 400 wide, and at least 800 in mode 2 when the panels sit
         ' side by side.
         If Me.SplitContainer1.SplitterDistance < 400 Then

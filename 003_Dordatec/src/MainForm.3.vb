@@ -370,15 +370,14 @@ Partial Public Class MainForm
             ' Each cell is reset to white first, so a highlight from an earlier value does not
             ' stay on.
             mydatagrid.Rows(RowIndex).Cells(i).Style.BackColor = Color.White
-            ' An empty cell is shown as blank, which also keeps the ToString calls below from
-            ' failing on Nothing.
-            If curCell.Value Is Nothing Then curCell.Value = blankString
-            If IsBlankValue(curCell.Value.ToString) Then
+            ' An empty cell is shown as blank, but for an image cell, which can show only an image.
+            If curCell.Value Is Nothing And Not TypeOf curCell Is DataGridViewImageCell Then curCell.Value = blankString
+            If IsBlankValue(Convert.ToString(curCell.Value)) Then
                 mydatagrid.Rows(RowIndex).Cells(i).Style.BackColor = Color.Yellow
             End If
             ' This check runs after the blank check, so a value that matches both ends up with the
             ' duplicate colour.
-            If IsDupValue(curCell.Value.ToString) Then
+            If IsDupValue(Convert.ToString(curCell.Value)) Then
                 mydatagrid.Rows(RowIndex).Cells(i).Style.BackColor = Color.YellowGreen
             End If
             mydatagrid.Rows.Item(RowIndex).Cells(i).ToolTipText = ""

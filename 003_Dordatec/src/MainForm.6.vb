@@ -158,6 +158,9 @@ Partial Public Class MainForm
                         comp2.Items.Add(Identity.Items(i))
                     Next
 
+                    ' Mono's grid edits the new-row line once it is current, and then gives it no
+                    ' cell for an added column: the current cell is cleared first.
+                    additionalvalue.CurrentCell = Nothing
                     additionalvalue.Columns.Add(comp1)
 
                     ' The sort column offers the identity items plus three extra entries. It goes
@@ -166,6 +169,7 @@ Partial Public Class MainForm
                     comp2.Items.Add(My.Resources.Spe18)
                     comp2.Items.Add(My.Resources.Spe19)
                     comp2.Items.Add(My.Resources.Spe20)
+                    sortordergrid.CurrentCell = Nothing
                     sortordergrid.Columns.Insert(1, comp2)
                 End If
         End Select

@@ -81,6 +81,10 @@ Partial Public Class MainForm
 
     End Sub
     Private Sub mydatagrid_RowsRemoved(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewRowsRemovedEventArgs) Handles mydatagrid.RowsRemoved
+        ' Mono's grid takes out the new-row placeholder, always the last row, and puts it back
+        ' when its window is made. The data rows are unchanged then, and without the placeholder
+        ' the counts below would skip the last of them.
+        If e.RowIndex = mydatagrid.RowCount And mydatagrid.RowCount > 0 Then Exit Sub
         ReCountRow()
         ReCountMaxRowID()
     End Sub
@@ -139,9 +143,9 @@ Partial Public Class MainForm
         Try
             For i As Integer = 0 To mydatagrid.RowCount - 2
                 Dim flag As Boolean = False
-                ' A row stays visible only if some cell from column 5 onward is not white, as
-                ' coloured in CellValueChanged.
-                For j As Integer = 5 To mydatagrid.ColumnCount - 1
+                ' A row stays visible only if some answer cell, from column 4 onward, is not
+                ' white, as coloured in CellValueChanged.
+                For j As Integer = 4 To mydatagrid.ColumnCount - 1
                     If mydatagrid.Rows(i).Cells(j).Style.BackColor <> White Then
                         flag = True
                         Exit For

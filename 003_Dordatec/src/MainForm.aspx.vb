@@ -208,7 +208,7 @@ Partial Public Class MainForm
     End Sub
 
     Function callrebuiltdata() As Boolean
-        If Not IsFileOpened And MainTabControl.SelectedIndex <> 0 Then
+        If Not IsFileOpened Then
             AskToOpenFile()
             MainTabControl.SelectTab(0)
         Else
