@@ -10,11 +10,11 @@ Public Class ExportTests
         Return Enumerable.Range(0, s.LastRowNum + 1).Select(Function(r) String.Join(" ", s.GetRow(r).Cells.Select(Function(c) c.ToString()))).ToArray()
     End Function
 
-    ''' <summary>Runs the job with the paper open and a fresh program.</summary>
-    Private Shared Sub WithPaper(ByVal job As Action(Of MainForm))
+    ''' <summary>Runs the job with the paper, and more sheets if given, open and a fresh program.</summary>
+    Private Shared Sub WithPaper(ByVal job As Action(Of MainForm), ByVal ParamArray more As String()())
         Ui.Fresh()
         Ui.Run(Sub(mf)
-                   ReadPaper.OpenPaper(mf)
+                   ReadPaper.OpenPaper(mf, more)
                    job(mf)
                End Sub)
     End Sub
@@ -51,13 +51,11 @@ Public Class ExportTests
 
     <Fact>
     Public Sub Report13TakesTheMiddleScoreOfAnOddCountAsTheMedian()
-        Ui.Fresh()
-        Ui.Run(Sub(mf)
-                   ' A fifth sheet scoring 0: scores 0, 1, 2, 2, 5.
-                   ReadPaper.OpenPaper(mf, {"6", "0", "C", "A", "B"})
-                   Dim text As String = File.ReadAllText(ReadPaper.ExportReport(mf, "1_3", AsHtml, ".html"))
-                   Assert.Contains("<tr><td>2</td><td>2</td><td>2</td><td>0</td><td>2</td>", text)
-               End Sub)
+        ' A fifth sheet scoring 0: scores 0, 1, 2, 2, 5.
+        WithPaper(Sub(mf)
+                      Dim text As String = File.ReadAllText(ReadPaper.ExportReport(mf, "1_3", AsHtml, ".html"))
+                      Assert.Contains("<tr><td>2</td><td>2</td><td>2</td><td>0</td><td>2</td>", text)
+                  End Sub, {"6", "0", "C", "A", "B"})
     End Sub
 
     <Fact>
