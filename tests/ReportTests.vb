@@ -205,7 +205,7 @@ Public Class ReportTests
                    Press(mf.Button18)
                    Assert.Equal("3,2", ids())
                    ' The sort row takes the place of the query's own ORDER BY clause.
-                   mf.sql.Text = "Select * from [database] where [Q3] like '%C%' order by [Q2] asc, [ID] desc"
+                   mf.sql.Text = "Select * from [database] where [Q3] like '%C%' ORDER BY [Q2] ASC, [ID] DESC"
                    mf.sortordergrid.Rows(0).Cells(2).Value = "↑"
                    Press(mf.Button18)
                    Assert.Equal("2,3", ids())

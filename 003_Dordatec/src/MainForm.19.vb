@@ -58,7 +58,7 @@ Partial Public Class MainForm
             ' An existing ORDER BY clause is replaced together with everything after it. When
             ' there is none, the sort clause from the grid is appended instead.
             If Regex.Matches(conString1, "\ order\ by\ ([^\]]{1,100})", RegexOptions.IgnoreCase).Count > 0 Then
-                conString1 = Regex.Replace(conString1, "\ order\ by\ (.*)", keywords)
+                conString1 = Regex.Replace(conString1, "\ order\ by\ (.*)", keywords, RegexOptions.IgnoreCase)
             Else
                 conString1 &= keywords
             End If
