@@ -34,6 +34,7 @@ Class Xmlhttp
     Public Sub loadXML()
 
 
+        threadDone = False
         t = New System.Threading.Thread(AddressOf NewXmlHttp)
         t.Start()
 
@@ -68,11 +69,11 @@ Class Xmlhttp
         Try
             Dim xmlRequest As String = "<?xml version=""1.0"" encoding=""UTF-8""?>" & vbCrLf & "<Requests>" & vbCrLf & "<Method>" & Method & "</Method>" & vbCrLf & "<Version>" & version & "</Version>" & vbCrLf & "<UniqueCode>" & uniquecode & "</UniqueCode>" & vbCrLf & "</Requests>"
 
-            Dim webClient As New WebClient()
-            webClient.Encoding = System.Text.Encoding.UTF8
-            webClient.Headers(HttpRequestHeader.ContentType) = "text/xml"
-            responseXml = webClient.UploadString(New Uri(url), xmlRequest)
-            webClient.Dispose()
+            Using webClient As New WebClient()
+                webClient.Encoding = System.Text.Encoding.UTF8
+                webClient.Headers(HttpRequestHeader.ContentType) = "text/xml"
+                responseXml = webClient.UploadString(New Uri(url), xmlRequest)
+            End Using
 
 
         Catch Ex As Exception
