@@ -54,6 +54,7 @@ Class BarcodeGroup
     '取得組合，init 為組合的初值
     Public Function GetCollections(Optional ByVal init As String = "") As String()
         ReDim Com(63) '每個手指不應超過 64 種可能
+        comIndex = 0
         GetCombination(init, 0)
         Return Com
     End Function
