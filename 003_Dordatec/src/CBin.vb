@@ -88,11 +88,11 @@ Public Class BitmapToFile
         source.UnlockBits(sourceData) ' Release bitmap data; work is done in the buffer now
 
         ' Create destination bitmap
-        Dim destination As Drawing.Bitmap = New Drawing.Bitmap(source.Width, source.Height, Drawing.Imaging.PixelFormat.Format32bppArgb)
+        Dim destination As Drawing.Bitmap = New Drawing.Bitmap(source.Width, source.Height, Drawing.Imaging.PixelFormat.Format1bppIndexed)
 
         ' Lock bitmap data (for writing)
         Dim destinationData As Drawing.Imaging.BitmapData = destination.LockBits(New Rectangle(0, 0, destination.Width, destination.Height),
-            Drawing.Imaging.ImageLockMode.WriteOnly, Drawing.Imaging.PixelFormat.Format32bppArgb)
+            Drawing.Imaging.ImageLockMode.WriteOnly, Drawing.Imaging.PixelFormat.Format1bppIndexed)
         Dim destinationBuffer As Integer = destinationData.Stride * destinationData.Height
         Dim bitonalBuffer As Byte() = New Byte(destinationBuffer - 1) {} ' Allocate bit buffer (need only 1 BPP)
 
@@ -116,7 +116,7 @@ Public Class BitmapToFile
             lumaBits = 128
             For x As Integer = 0 To width - 1
                 ' Accumulate gray sum 
-                pixelTotal = CInt(pixelBuffer(sourceIndex + 1)) + pixelBuffer(sourceIndex + 2) + pixelBuffer(sourceIndex + 3)
+                pixelTotal = CInt(pixelBuffer(sourceIndex)) + pixelBuffer(sourceIndex + 1) + pixelBuffer(sourceIndex + 2)
 
                 ' Output white pixel
                 If (pixelTotal > lumaRed) Then
