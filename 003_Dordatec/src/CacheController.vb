@@ -167,7 +167,10 @@ Public Class CacheController
                     Dim by As Byte() = IO.File.ReadAllBytes(imagepath)
                     ms.Write(by, 0, by.Length)
                     ms.Seek(0, IO.SeekOrigin.Begin)
-                    Dim b As New Bitmap(ms)
+                    Dim b As Bitmap
+                    Using src As New Bitmap(ms)
+                        b = New Bitmap(src)
+                    End Using
                     ms.Close()
                     dic.Add(k.Key, b)
                     fetchedkeys.Add(k.Key)
