@@ -20,7 +20,7 @@ Public Class CryperDialog
                 PaperPath = file.DirectoryName
                 ' Decrypt mode keeps the folder and the bare name apart, so C:\x\work.enc gives
                 ' C:\x and work.
-                Filename = file.Name.Replace(".enc", "")
+                Filename = file.Name.Substring(0, file.Name.Length - 4)
                 IsDecrypt = True
                 GroupBox1.Visible = False
                 GroupBox2.Visible = True
