@@ -135,8 +135,10 @@ Public Class EditPaperInfo
             MainForm.EditPathHistory(Currenttitle, NewFolderName, System.IO.Directory.GetParent(Path).FullName & "/" & NewFolderName)
             MainForm.EditInfoData(System.IO.Directory.GetParent(Path).FullName & "/" & NewFolderName, "title", Me.title.Text)
             MainForm.loadquelist("")
+            Return True
         Catch ex As Exception
             MsgBox(My.Resources.Editpaper3 & ex.Message, MsgBoxStyle.Exclamation)
+            Return False
         End Try
 
     End Function
@@ -236,17 +238,22 @@ Public Class EditPaperInfo
                 If MsgBox(My.Resources.Editpaper4, vbYesNo) = vbYes Then
                     ' The open paper is closed before its folder is moved.
                     MainForm.ClosePaper()
-                    ChangeFolderName(PaperPathToEdit, Me.title.Text)
+                    If Not ChangeFolderName(PaperPathToEdit, Me.title.Text) Then
+                        Return False
+                    End If
                 Else
                     Me.Dispose()
                 End If
             Else
-                ChangeFolderName(PaperPathToEdit, Me.title.Text)
+                If Not ChangeFolderName(PaperPathToEdit, Me.title.Text) Then
+                    Return False
+                End If
             End If
         End If
 
         MsgBox(My.Resources.Editpaper5, MsgBoxStyle.Information)
         DialogResult = Windows.Forms.DialogResult.OK
+        Return True
     End Function
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
