@@ -99,9 +99,10 @@ Class PDF_ImgExtraction
                 If pDimg.Width > 50 And pDimg.Height > 50 Then
                     Using img_i As New MemoryStream
                         pDimg.Save(img_i, ImageFormat.Png)
-                        Dim bitmapd As New Bitmap(pDimg)
+                        Using bitmapd As New Bitmap(pDimg)
 
-                        bitmapd.Save(filepath)
+                            bitmapd.Save(filepath)
+                        End Using
                         result = True
                     End Using
                 End If
@@ -146,6 +147,7 @@ Public Class TIF_ImgExtraction
             Else
                 Results.Add(tifFile)
             End If
+            bmp.Dispose()
             tif_file.Close()
         End Using
         Return Results
