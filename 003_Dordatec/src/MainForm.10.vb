@@ -42,7 +42,7 @@ Partial Public Class MainForm
                     paperpreview.ImageLocation = Application.StartupPath & "/template/img/encrypt.jpg"
                 End If
                 '设置试卷信息
-                info_title.Text = New FileInfo(path).Name.Replace(".enc", "")
+                info_title.Text = IO.Path.GetFileNameWithoutExtension(path)
                 info_databaseready.Text = "***"
                 info_totalrow.Text = "***"
                 info_question.Text = "***"
@@ -458,6 +458,7 @@ Partial Public Class MainForm
                             ElseIf CurPaperConfig.StructureRow.Cell(J - 4).Type = DataCell.DataType.combine Then
                                 cri &= BracketName(queTitle & "_tag") & ","
                                 If mydatagrid.Rows(I).Cells(J).Tag Is Nothing Then mydatagrid.Rows(I).Cells(J).Tag = ""
+                                curValueTag = ""
                                 If mydatagrid.Rows(I).Cells(J).Tag.ToString <> "" Then
                                     curValueTag = mydatagrid.Rows(I).Cells(J).Tag.ToString
                                 End If
@@ -517,7 +518,7 @@ Partial Public Class MainForm
 
         ' The value is cut into one equal slice per non-empty tag. With tags "a,b,c" and "xxyyzz",
         ' TagLen is 2 and the result is "a*xx//b*yy//c*zz//". With 7 characters the last one is
-        ' dropped. With 8, TagLen rounds to 3 and Substring runs past the end and throws. If there
+        ' dropped. With 8, TagLen rounds to 3 and the last slice holds the 2 characters left. If there
         ' is no non-empty tag, the division is by zero and CInt throws OverflowException.
         TagLen = CInt(CurValue.Length / TagCount)
         TagCount = 0
@@ -527,6 +528,7 @@ Partial Public Class MainForm
                 If TagCount - CurIndex > TagLen And TagCount - CurIndex < 2 * TagLen Then
                     TagLen = TagCount - CurIndex
                 End If
+                If CurIndex + TagLen > CurValue.Length Then TagLen = CurValue.Length - CurIndex
                 RetureStr &= Tag & "*" & CurValue.Substring(CurIndex, TagLen) & "//"
                 CurIndex += TagLen
             End If
@@ -597,6 +599,7 @@ Partial Public Class MainForm
             updatecmd.CommandText = "update [data] set rank=" & SameNumScore & " where autoid=" & mdbr(1).ToString
             updatecmd.ExecuteNonQuery()
         End While
+        mdbr.Close()
         ' CurRank still at 1 means no non-answer row was read.
         If CurRank = 1 Then MsgBox(My.Resources.Msg18, MsgBoxStyle.Information)
     End Sub
