@@ -185,14 +185,15 @@ Partial Public Class MainForm
                 If reportdatalist.Columns.Contains(QueTitles(qIndex)) Then
                     ' IsBlank(row) is cleared whenever a blank or a double value is found, so it
                     ' stays True only for sheets with neither. perfectCount at the end counts
-                    ' exactly those sheets.
+                    ' exactly those sheets. A label in the current language was already counted
+                    ' by the loop above; one in another language is counted here.
                     If IsBlankValue(reportdatalist.Rows(dtRowIndex).Cells(QueTitles(qIndex)).Value.ToString) Then
                         IsBlank(dtRowIndex) = False ' 只要不是空白，就不是全空白；全部选择了空白才是全空白
-                        QueSelected(qIndex, dtColIndex) += 1
+                        If reportdatalist.Rows(dtRowIndex).Cells(QueTitles(qIndex)).Value.ToString <> blankString Then QueSelected(qIndex, dtColIndex - 2) += 1
                     End If
                     If IsDupValue(reportdatalist.Rows(dtRowIndex).Cells(QueTitles(qIndex)).Value.ToString) Then
                         IsBlank(dtRowIndex) = False ' 只要不是空白，就不是全空白；全部选择了空白才是全空白
-                        QueSelected(qIndex, dtColIndex + 1) += 1
+                        If reportdatalist.Rows(dtRowIndex).Cells(QueTitles(qIndex)).Value.ToString <> dupString Then QueSelected(qIndex, dtColIndex - 1) += 1
                     End If
                 End If
 
@@ -256,6 +257,8 @@ Partial Public Class MainForm
             blankCount = 0
             dupCount = 0
             valueIndex = 0
+            userscore = 0
+            ShowTitle = True
             cellindex = 0
             QueCounter = 0
             AnaString = ""
@@ -313,7 +316,9 @@ Partial Public Class MainForm
                             ' NPOI column width is in 1/256 of a character, so a 200-pixel image
                             ' gives 2000 units, about 7.8 characters. On failure the exception
                             ' text goes into the cell and the sheet still continues.
-                            excelsheet.SetColumnWidth(excelcolumnindex, New Bitmap(imgfilename).Width * 10)
+                            Using bmp As New Bitmap(imgfilename)
+                                excelsheet.SetColumnWidth(excelcolumnindex, bmp.Width * 10)
+                            End Using
                         Catch ex As Exception
                             excelcell.SetCellValue(ex.Message)
                         End Try
@@ -398,6 +403,8 @@ Partial Public Class MainForm
 
                     If nojoin Then
                         score = GetQueScore(QueTitles(QueNo), reportdatalist.Rows(qIndex).Cells(QueTitles(QueNo)).Value.ToString)
+                    Else
+                        score = 0
                     End If
                 Else
                     '否则，该位置有两个以上子题可能出现，分别判断一下，
@@ -414,9 +421,8 @@ Partial Public Class MainForm
                         If IsDupValue(reportdatalist.Rows(qIndex).Cells(QueTitles(QueNo)).Value.ToString) Then dupCount += 1
                     End If
                     If ShowTitle Then
-                        ' ShowTitle is True only for the first output sheet, and userscore is
-                        ' never reset. Every sheet's [$totalscore] therefore shows the first
-                        ' sheet's sum.
+                        ' ShowTitle and userscore are reset for each sheet, so every sheet's
+                        ' [$totalscore] shows that sheet's own sum.
                         userscore += score
                     End If
 
@@ -470,7 +476,7 @@ Partial Public Class MainForm
             If ShowTitle Then ShowTitle = False
 
             tempQueString = Replace(tempQueString, "[$totalscore]", userscore.ToString)
-            tempQueString = Replace(tempQueString, "[$userscore]", valueIndex.ToString)
+            tempQueString = Replace(tempQueString, "[$userscore]", userscore.ToString)
             tempQueString = Replace(tempQueString, "[$dup]", dupCount.ToString)
             tempQueString = Replace(tempQueString, "[$blank]", blankCount.ToString)
             tempQueString = Replace(tempQueString, "[$wrong]", wrongCount.ToString)
