@@ -205,13 +205,14 @@ Partial Public Class MainForm
                     '20110207 Add a new function for black question and dup question
                     If IsBlankValue(reportdatalist.Rows(OptionIndex).Cells(tmpoptcount(ItemIndex)).Value.ToString) Then
                         ' A blank or duplicate mark on any question removes the student from the
-                        ' [$perfect] count.
+                        ' [$perfect] count. A label in the current language was already counted
+                        ' by the loop above; one in another language is counted here.
                         QueNeedOut(OptionIndex) = False
-                        counter(ItemIndex, StunumCorrect) += 1
+                        If reportdatalist.Rows(OptionIndex).Cells(tmpoptcount(ItemIndex)).Value.ToString <> blankString Then counter(ItemIndex, StunumCorrect - 2) += 1
                     End If
                     If IsDupValue(reportdatalist.Rows(OptionIndex).Cells(tmpoptcount(ItemIndex)).Value.ToString) Then
                         QueNeedOut(OptionIndex) = False
-                        counter(ItemIndex, StunumCorrect + 1) += 1
+                        If reportdatalist.Rows(OptionIndex).Cells(tmpoptcount(ItemIndex)).Value.ToString <> dupString Then counter(ItemIndex, StunumCorrect - 1) += 1
                     End If
                     RowScore(ItemIndex) = GetOptionWeight(tmpoptcount(ItemIndex), reportdatalist.Rows(OptionIndex).Cells(tmpoptcount(ItemIndex)).Value.ToString()) * GetQueScore(tmpoptcount(ItemIndex), reportdatalist.Rows(OptionIndex).Cells(tmpoptcount(ItemIndex)).Value.ToString())
                 End If
