@@ -163,7 +163,10 @@ Partial Public Class MainForm
         mydatagrid.Rows(RowIndex).Cells(1).Value = FinalxValue
 
 
-        Dim tempyvalue As String = mydatagrid.Rows(RowIndex).Cells(2).Value.ToString
+        Dim tempyvalue As String = "0"
+        If Not mydatagrid.Rows(RowIndex).Cells(2).Value Is Nothing Then
+            tempyvalue = mydatagrid.Rows(RowIndex).Cells(2).Value.ToString
+        End If
         Dim FinalyValue As String = ""
         If tempyvalue = "0" Then
             For i = 0 To CurPaperConfig.TotalTempate - 1
@@ -180,6 +183,7 @@ Partial Public Class MainForm
             End If
         Next
         mydatagrid.Rows(RowIndex).Cells(2).Value = FinalyValue
+        Return True
     End Function
     Public Function IsValidTitle(ByVal str As String) As Boolean
         ' True only when the text has none of \ / : * ? < > |, the characters Windows rejects in
@@ -217,8 +221,11 @@ Partial Public Class MainForm
             reader.Close()
             MyComm.Dispose()
         Else
+            reader.Close()
+            MyComm.Dispose()
             Me.Enabled = True
         End If
+        conn.Close()
     End Function
     Public Function AskForSaving() As MsgBoxResult
         ' Cancel is offered only when registered. Otherwise the choice is Yes or No.
