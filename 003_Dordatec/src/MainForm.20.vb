@@ -273,6 +273,8 @@ Partial Public Class MainForm
             ' dialog and re-enabling the form.
             CreateErrorList()
         Catch ex As Exception
+            ErrorWorkCancelled = True
+            If File.Exists(CurPaperConfig.PaperPath & "/image/ErrList/list.xml") Then File.Delete(CurPaperConfig.PaperPath & "/image/ErrList/list.xml")
         End Try
     End Sub
     Private Sub buildErrorlist_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs)
@@ -318,37 +320,38 @@ Partial Public Class MainForm
             End If
             curPage = 1
             For col As Integer = 4 To mydatagrid.ColumnCount + 3
-                curPage = GetAbsPageID(col - 4)
-                Dim forecolor = mydatagrid.Rows(row).Cells(col - 4).Style.BackColor
-                ' Cells whose back colour is neither white nor pink count as problem answers.
-                If Not forecolor = Color.White And Not forecolor = Color.Pink Then
-                    ' A new row element starts whenever the sheet id or the page changes, and the
-                    ' page image is loaded only then. The list therefore always opens with one
-                    ' empty row element.
-                    If (mydatagrid.Rows(row).Cells(0).Value.ToString <> oldrowid) Or (oldpage <> curPage) Then
-                        oldpage = curPage
-                        oldrowid = mydatagrid.Rows(row).Cells(0).Value.ToString
-                        File.AppendAllText(CurPaperConfig.PaperPath & "/image/ErrList/list.xml", "</row><row><rowid>" & oldrowid & "</rowid>")
+                Try
+                    curPage = GetAbsPageID(col - 4)
+                    Dim forecolor = mydatagrid.Rows(row).Cells(col - 4).Style.BackColor
+                    ' Cells whose back colour is neither white nor pink count as problem answers.
+                    If Not forecolor = Color.White And Not forecolor = Color.Pink Then
+                        ' A new row element starts whenever the sheet id or the page changes, and the
+                        ' page image is loaded only then. The list therefore always opens with one
+                        ' empty row element.
+                        If (mydatagrid.Rows(row).Cells(0).Value.ToString <> oldrowid) Or (oldpage <> curPage) Then
+                            oldpage = curPage
+                            oldrowid = mydatagrid.Rows(row).Cells(0).Value.ToString
+                            File.AppendAllText(CurPaperConfig.PaperPath & "/image/ErrList/list.xml", "</row><row><rowid>" & oldrowid & "</rowid>")
+                            If System.IO.File.Exists(CurPaperConfig.PaperPath & "/image/img_" & oldrowid & "_p" & curPage & ".jpg") Then
+                                If Not img Is Nothing Then img.Dispose()
+                                img = New ImageArray(CurPaperConfig.PaperPath & "/image/img_" & oldrowid & "_p" & curPage & ".jpg", True)
+                                targetimg = New ImgProcese(img)
+                            End If
+                        End If
+                        ' The sheet's recorded origin for each page is kept in cells 1 and 2 as comma
+                        ' lists, one entry per page. Its difference from the template origin shifts
+                        ' every box. Example: a template origin X of 100 and cell 1 "112,98" on page 1
+                        ' give offsetx 12, so the box "200,300,260,330" is cut from x 212 to 272.
+                        Dim offsetx As Integer = CInt(Split(mydatagrid.Rows(row).Cells(1).Value.ToString, ",")(curPage - 1)) - CurPaperConfig.Template(curPage - 1).Origin.X
+                        Dim offsety As Integer = CInt(Split(mydatagrid.Rows(row).Cells(2).Value.ToString, ",")(curPage - 1)) - CurPaperConfig.Template(curPage - 1).Origin.Y
+                        Dim coorlist As String() = Split(ColCoor(col - 4 - 4), ",")
+                        File.AppendAllText(CurPaperConfig.PaperPath & "/image/ErrList/list.xml", "<item><queid>" & col - 4 - 4 & "</queid><queheader><![CDATA[" & mydatagrid.Columns(col - 4).HeaderText & "]]></queheader><preview><![CDATA[Err_" & oldrowid & "_" & GetQueName(col - 4 - 4) & ".jpg]]></preview><width>" & CInt(coorlist(2)) - CInt(coorlist(0)) & "</width><height>" & CInt(coorlist(3)) - CInt(coorlist(1)) & "</height><atpage>" & curPage & "</atpage></item>")
+                        ' The crop runs only when this sheet's page image exists. The list entry above
+                        ' is written either way.
                         If System.IO.File.Exists(CurPaperConfig.PaperPath & "/image/img_" & oldrowid & "_p" & curPage & ".jpg") Then
-                            img = New ImageArray(CurPaperConfig.PaperPath & "/image/img_" & oldrowid & "_p" & curPage & ".jpg", True)
-                            targetimg = New ImgProcese(img)
+                            targetimg.CutToImg(CInt(coorlist(0)) + offsetx, CInt(coorlist(1)) + offsety, CInt(coorlist(2)) + offsetx, CInt(coorlist(3)) + offsety, CurPaperConfig.PaperPath & "/image/ErrList/Err_" & oldrowid & "_" & GetQueName(col - 4 - 4) & ".jpg", True)
                         End If
                     End If
-                    ' The sheet's recorded origin for each page is kept in cells 1 and 2 as comma
-                    ' lists, one entry per page. Its difference from the template origin shifts
-                    ' every box. Example: a template origin X of 100 and cell 1 "112,98" on page 1
-                    ' give offsetx 12, so the box "200,300,260,330" is cut from x 212 to 272.
-                    Dim offsetx As Integer = CInt(Split(mydatagrid.Rows(row).Cells(1).Value.ToString, ",")(curPage - 1)) - CurPaperConfig.Template(curPage - 1).Origin.X
-                    Dim offsety As Integer = CInt(Split(mydatagrid.Rows(row).Cells(2).Value.ToString, ",")(curPage - 1)) - CurPaperConfig.Template(curPage - 1).Origin.Y
-                    Dim coorlist As String() = Split(ColCoor(col - 4 - 4), ",")
-                    File.AppendAllText(CurPaperConfig.PaperPath & "/image/ErrList/list.xml", "<item><queid>" & col - 4 - 4 & "</queid><queheader><![CDATA[" & mydatagrid.Columns(col - 4).HeaderText & "]]></queheader><preview><![CDATA[Err_" & oldrowid & "_" & GetQueName(col - 4 - 4) & ".jpg]]></preview><width>" & CInt(coorlist(2)) - CInt(coorlist(0)) & "</width><height>" & CInt(coorlist(3)) - CInt(coorlist(1)) & "</height><atpage>" & curPage & "</atpage></item>")
-                    ' The crop runs only when this sheet's page image exists. The list entry above
-                    ' is written either way.
-                    If System.IO.File.Exists(CurPaperConfig.PaperPath & "/image/img_" & oldrowid & "_p" & curPage & ".jpg") Then
-                        targetimg.CutToImg(CInt(coorlist(0)) + offsetx, CInt(coorlist(1)) + offsety, CInt(coorlist(2)) + offsetx, CInt(coorlist(3)) + offsety, CurPaperConfig.PaperPath & "/image/ErrList/Err_" & oldrowid & "_" & GetQueName(col - 4 - 4) & ".jpg", True)
-                    End If
-                End If
-                Try
                 Catch ex As Exception
                     ShowErr(ex.Message & "Rowindex= " & col & "  CurPage=" & curPage & "   CurImgID=" & oldrowid)
                 End Try
