@@ -204,7 +204,11 @@ Partial Public Class MainForm
         sfd1.Filter = "Txt file(*.txt)|*.txt|RTF file(*.rtf)|*.rtf"
 
         If Me.sfd1.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            indexinglog.SaveFile(sfd1.FileName)
+            If sfd1.FilterIndex = 1 Then
+                indexinglog.SaveFile(sfd1.FileName, RichTextBoxStreamType.PlainText)
+            Else
+                indexinglog.SaveFile(sfd1.FileName)
+            End If
         End If
     End Sub
 
@@ -353,7 +357,7 @@ Partial Public Class MainForm
         ' CHT or CHS receives the English block.
         destgenxmlfile = MovieCacheFolder() & "/genxml" & UILanguage.ToString("d") & ".dat"
         Dim DestFile As IO.FileStream
-        DestFile = IO.File.OpenWrite(destgenxmlfile)
+        DestFile = IO.File.Create(destgenxmlfile)
         If UILanguage = Language.CHT Then
             DestFile.Write(cht, 0, cht.Length)
         ElseIf UILanguage = Language.CHS Then
@@ -447,8 +451,8 @@ Partial Public Class MainForm
         End If
     End Sub
     Private Sub reportque_EditToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles reportque_EditToolStripMenuItem.Click
-        ' This expects at least one selected row. The double-click path calls it without that
-        ' check.
+        ' This expects at least one selected row. The double-click path checks that before
+        ' calling it.
         Dim row As DataGridViewRow = reportQue.SelectedRows(0)
         Dim tmpque As AddSpecQue.ReportQue
         If row.Tag Is Nothing Then
@@ -481,6 +485,7 @@ Partial Public Class MainForm
         CallSaveScore()
     End Sub
     Private Sub reportQue_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles reportQue.DoubleClick
+        If reportQue.SelectedRows.Count = 0 Then Return
         reportque_EditToolStripMenuItem_Click(Nothing, Nothing)
     End Sub
 
