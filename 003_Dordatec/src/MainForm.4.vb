@@ -357,7 +357,7 @@ Partial Public Class MainForm
             CurrentDataStripe.IsNewRow = False
             CurrentDataStripe._OriginFound = start
             CurrentDataStripe.RowIndexInDataGrid = RowIndex
-            CurrentDataStripe.AddAngle = Double.Parse(Me.rt.Text)
+            If IsNumeric(Me.rt.Text) Then CurrentDataStripe.AddAngle = Double.Parse(Me.rt.Text)
 
             mydatagrid.Rows(RowIndex).ReadOnly = False
         Else
@@ -466,7 +466,11 @@ Partial Public Class MainForm
 
 
     Private Sub OMRWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
-        AfterDataCap(e.Result)
+        If e.Error Is Nothing Then
+            AfterDataCap(e.Result)
+        Else
+            ShowErr(e.Error.Message)
+        End If
         omrprogressbar.Visible = False
         WorkerList.Remove(CType(sender, BackgroundWorker))
 
