@@ -17,7 +17,7 @@ Partial Public Class MainForm
             ' Must match the text AddCondition_Click_1 writes: number and dot, Spe16, question,
             ' logic, value, Spe17, event, separated by single spaces. Logic must be one of Spe5 to
             ' Spe10, event Spe14 or Spe15, and the value may not contain Spe17.
-            Dim rule As String = "(\d)\." & My.Resources.Spe16 & "\ (.*)\ (" & My.Resources.Spe5 & "|" & My.Resources.Spe6 & "|" & My.Resources.Spe7 & "|" & My.Resources.Spe8 & "|" & My.Resources.Spe9 & "|" & My.Resources.Spe10 & ")\ ([^" & My.Resources.Spe17 & "]*)\ " & My.Resources.Spe17 & "\ (" & My.Resources.Spe14 & "|" & My.Resources.Spe15 & ")"
+            Dim rule As String = "(\d+)\." & My.Resources.Spe16 & "\ (.*)\ (" & My.Resources.Spe5 & "|" & My.Resources.Spe6 & "|" & My.Resources.Spe7 & "|" & My.Resources.Spe8 & "|" & My.Resources.Spe9 & "|" & My.Resources.Spe10 & ")\ ([^" & My.Resources.Spe17 & "]*)\ " & My.Resources.Spe17 & "\ (" & My.Resources.Spe14 & "|" & My.Resources.Spe15 & ")"
             Dim cdt As Match = Regex.Match(cdtasstr, rule, RegexOptions.IgnoreCase)
             If cdt.Success Then
                 EventTable(index) = New String(4) {}
@@ -156,14 +156,14 @@ Partial Public Class MainForm
             Dim talbeRows As New List(Of DataGridViewRow)
             For Each file As String In ofd1.FileNames
                 ' PDF and TIFF files add one row per extracted image; any other file adds one row.
-                If file.EndsWith("pdf") Then
+                If file.EndsWith("pdf", StringComparison.OrdinalIgnoreCase) Then
                     Dim extractor As New PDF_ImgExtraction()
                     Dim paths As List(Of String) = extractor.ExtractImage(file)
                     For Each path As String In paths
                         talbeRows.Add(CreatePicRow(New FileInfo(path)))
                         i += 1
                     Next
-                ElseIf file.EndsWith("tif") Or file.EndsWith("tiff") Then
+                ElseIf file.EndsWith("tif", StringComparison.OrdinalIgnoreCase) Or file.EndsWith("tiff", StringComparison.OrdinalIgnoreCase) Then
                     Dim extractor As New TIF_ImgExtraction()
                     Dim paths As List(Of String) = extractor.ExtractImage(file)
                     For Each path As String In paths
