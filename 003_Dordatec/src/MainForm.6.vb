@@ -101,6 +101,7 @@ Partial Public Class MainForm
                                 reportlist.Nodes(i).Nodes(j).Name = "20" 'default width
                             End If
                             ' defaultvalue is declared once for the whole load.
+                            defaultvalue = ""
                             If sxn.SelectNodes("addtionalvaribles").Count = 1 Then defaultvalue = sxn.SelectSingleNode("addtionalvaribles").InnerText
                             reportlist.Nodes(i).Nodes(j).ToolTipText = sxn.SelectSingleNode("description").InnerText
                             ' The node Name packs four fields separated by "[$;$]": page size,
@@ -113,7 +114,7 @@ Partial Public Class MainForm
                     Next
                     LoadReportPlugins()
                     reportlist.ExpandAll()
-                    reportlist.SelectedNode = reportlist.Nodes(0).Nodes(0)
+                    If reportlist.Nodes.Count > 0 Then reportlist.SelectedNode = reportlist.Nodes(0).Nodes(0)
                     reportlist.Focus()
                 End If
 
@@ -635,11 +636,12 @@ Partial Public Class MainForm
 
     ''' <summary>
     ''' Steps one cell to the right and wraps to column 4 of the next row. Columns 0 to 3 are never
-    ''' visited, and neither is the last row. Each skipped cell re-enters this handler, so every
-    ''' cell passed over before a match adds one nested call.
+    ''' visited, and neither is the last row. Each skipped cell jumps back to the step, so cells
+    ''' passed over before a match are handled within the same call.
     ''' </summary>
     Private Sub TimerForAutoSelection_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerForAutoSelection.Tick
         Dim firsttime As Boolean = False
+NextCell:
         PlayingColIndex += 1
         If PlayingColIndex = mydatagrid.ColumnCount Then
             PlayingColIndex = 4
@@ -657,19 +659,16 @@ Partial Public Class MainForm
         Select Case AutoSelectMode
             Case PlayingMode.BlankItem
                 If mydatagrid.Rows(PlayingRowIndex).Cells(PlayingColIndex).Value.ToString <> blankString Then
-                    TimerForAutoSelection_Tick(sender, e)
-                    Exit Sub
+                    GoTo NextCell
                 End If
             Case PlayingMode.DuplicateItem
                 If mydatagrid.Rows(PlayingRowIndex).Cells(PlayingColIndex).Value.ToString <> dupString Then
-                    TimerForAutoSelection_Tick(sender, e)
-                    Exit Sub
+                    GoTo NextCell
                 End If
             Case PlayingMode.ErrorItem
                 Dim samplevalue As String = mydatagrid.Rows(PlayingRowIndex).Cells(PlayingColIndex).Value.ToString
                 If samplevalue <> dupString And samplevalue <> blankString Then
-                    TimerForAutoSelection_Tick(sender, e)
-                    Exit Sub
+                    GoTo NextCell
                 End If
             Case PlayingMode.Random
                 ' A new Random is seeded from the clock on every tick.
