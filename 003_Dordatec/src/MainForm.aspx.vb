@@ -51,15 +51,16 @@ Partial Public Class MainForm
         cmd.Connection = mdb
         cmd.CommandText = "select rank from [data] where isanswer<>'1' and id=?"
         cmd.Parameters.AddWithValue("@id", RowID.ToString())
-        Dim myReader As OleDbDataReader = cmd.ExecuteReader
+        Using myReader As OleDbDataReader = cmd.ExecuteReader
 
-        Do While myReader.Read()
-            If myReader(0).ToString = "" Then
-                Return 0
-            Else
-                Return CInt(myReader(0).ToString)
-            End If
-        Loop
+            Do While myReader.Read()
+                If myReader(0).ToString = "" Then
+                    Return 0
+                Else
+                    Return CInt(myReader(0).ToString)
+                End If
+            Loop
+        End Using
         Return 0
     End Function
 
@@ -72,14 +73,15 @@ Partial Public Class MainForm
         cmd.Connection = mdb
         cmd.CommandText = "select rank,score from [data] where isanswer<>'1' and id=?"
         cmd.Parameters.AddWithValue("@id", RowID.ToString())
-        Dim myReader As OleDbDataReader = cmd.ExecuteReader
-
         Dim result() As Integer = {0, 0}
 
-        Do While myReader.Read
-            result = {CInt(myReader(0).ToString), CInt(myReader(1).ToString)}
-            Exit Do
-        Loop
+        Using myReader As OleDbDataReader = cmd.ExecuteReader
+
+            Do While myReader.Read
+                result = {If(myReader(0).ToString = "", 0, CInt(myReader(0).ToString)), If(myReader(1).ToString = "", 0, CInt(myReader(1).ToString))}
+                Exit Do
+            Loop
+        End Using
 
         Return result
     End Function
