@@ -62,7 +62,7 @@ Friend Class MyBarCode
     ''' </summary>
     Dim Code128AValue As String() = New String() {" ", "!", """", "#", "$", "%", "&", "'", "(", ")", "*", "+", ",", "-", ".", "/", "0", "1", "2", "3", "4", "5", "6", "7", "8", "9", ":", ";", "<", "=", ">", "?", "@", "A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O", "P", "Q", "R", "S", "T", "U", "V", "W", "X", "Y", "Z", "[", "\", "]", "^", "_", Chr(0), Chr(1), Chr(2), Chr(3), Chr(4), Chr(5), Chr(6), Chr(7), Chr(8), Chr(9), Chr(10), Chr(11), Chr(12), Chr(13), Chr(14), Chr(15), Chr(16), Chr(17), Chr(18), Chr(19), Chr(20), Chr(21), Chr(22), Chr(23), Chr(24), Chr(25), Chr(26), Chr(27), Chr(28), Chr(29), Chr(30), Chr(31), "FNC 3", "FNC 2", "SHIFT", "CODE C", "CODE B", "FNC 4", "FNC 1", "1", "2", "3", "STOP"}
 
-    Dim Code128BValue As String() = New String() {" ", "!", """", "#", "$", "%", "&", "'", "(", ")", "*", "+", ",", "-", ".", "/", "0", "1", "2", "3", "4", "5", "6", "7", "8", "9", ":", ";", "<", "=", ">", "?", "@", "A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O", "P", "Q", "R", "S", "T", "U", "V", "W", "X", "Y", "Z", "[", "\", "]", "^", "_", "'", "a", "b", "c", "d", "e", "f", "g", "h", "i", "j", "k", "l", "m", "n", "o", "p", "q", "r", "s", "t", "u", "v", "w", "x", "y", "z", "{", "|", "}", "~", "DEL", "FNC 3", "FNC 2", "SHIFT", "CODE C", "FNC 4", "CODE A", "FNC 1", "1", "2", "3", "STOP"}
+    Dim Code128BValue As String() = New String() {" ", "!", """", "#", "$", "%", "&", "'", "(", ")", "*", "+", ",", "-", ".", "/", "0", "1", "2", "3", "4", "5", "6", "7", "8", "9", ":", ";", "<", "=", ">", "?", "@", "A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O", "P", "Q", "R", "S", "T", "U", "V", "W", "X", "Y", "Z", "[", "\", "]", "^", "_", "`", "a", "b", "c", "d", "e", "f", "g", "h", "i", "j", "k", "l", "m", "n", "o", "p", "q", "r", "s", "t", "u", "v", "w", "x", "y", "z", "{", "|", "}", "~", "DEL", "FNC 3", "FNC 2", "SHIFT", "CODE C", "FNC 4", "CODE A", "FNC 1", "1", "2", "3", "STOP"}
 
     Dim Code128CValue As String() = New String() {"00", "01", "02", "03", "04", "05", _
         "06", "07", "08", "09", "10", "11", "12", "13", "14", "15", "16", "17", "18", _
@@ -113,7 +113,7 @@ Friend Class MyBarCode
         Chr(23), Chr(24), Chr(25), Chr(26)}
 
     Dim Code93Ex2Value As String() = New String() {Chr(27), _
-        Chr(28), Chr(29), Chr(30), Chr(31), Chr(59), "<<", Chr(61), Chr(62), Chr(63), _
+        Chr(28), Chr(29), Chr(30), Chr(31), Chr(59), Chr(60), Chr(61), Chr(62), Chr(63), _
         Chr(91), Chr(92), Chr(93), Chr(94), Chr(95), Chr(123), Chr(124), Chr(125), _
         Chr(126), Chr(127), Chr(0), Chr(64), "`"}
 
@@ -334,12 +334,12 @@ Friend Class MyBarCode
 
                     If CSingle > 3 Then
                         tmp = Math.Floor(CDouble)
-                        If tmp < idx Then tmp = idx
+                        If tmp < 1 Then tmp = 1
                         If tmp > 4 Then tmp = 4
                         y128 = New BarDigit(New Integer() {tmp})
                     ElseIf CSingle < 1 / 3 Then
                         tmp = Math.Ceiling(CDouble)
-                        If tmp < idx Then tmp = idx
+                        If tmp < 1 Then tmp = 1
                         If tmp > 4 Then tmp = 4
                         y128 = New BarDigit(New Integer() {tmp})
                     ElseIf CDouble < 4 And CDouble > 1 Then
@@ -464,12 +464,12 @@ Friend Class MyBarCode
 
                     If CSingle > 3 Then
                         tmp = Math.Floor(CDouble)
-                        If tmp < idx Then tmp = idx
+                        If tmp < 1 Then tmp = 1
                         If tmp > 4 Then tmp = 4
                         y93 = New BarDigit(New Integer() {tmp})
                     ElseIf CSingle < 1 / 3 Then
                         tmp = Math.Ceiling(CDouble)
-                        If tmp < idx Then tmp = idx
+                        If tmp < 1 Then tmp = 1
                         If tmp > 4 Then tmp = 4
                         y93 = New BarDigit(New Integer() {tmp})
                     ElseIf CDouble < 4 And CDouble > 1 Then
@@ -519,7 +519,7 @@ Friend Class MyBarCode
                                     End If
                                 End If
                             End If
-                            Return ts
+                            Return ""
                         Else
                             check1 = True
                         End If
