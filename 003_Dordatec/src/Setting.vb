@@ -45,6 +45,8 @@ Public Class Setting
                 updater.Dispose()
             Catch ex As Exception
                 MsgBox(ex.Message)
+            Finally
+                If reader IsNot Nothing Then reader.Close()
             End Try
         End If
     End Function
@@ -58,6 +60,7 @@ Public Class Setting
 
     Private Sub Setting_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp, TabControl1.KeyUp
         If e.KeyValue = Keys.Escape Then
+            acc.Close()
             Dispose()
         End If
     End Sub
@@ -98,6 +101,8 @@ Public Class Setting
             updater.Dispose()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            If reader IsNot Nothing Then reader.Close()
         End Try
     End Sub
 
