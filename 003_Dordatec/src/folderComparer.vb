@@ -25,10 +25,10 @@ Public Class DataGridComparer
 
     Implements IComparer
     Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements System.Collections.IComparer.Compare
-        ' A numeric pair compares by value after CInt rounding, so "2.1" and "2.4" compare as
+        ' A numeric pair compares by value after rounding to a whole number, so "2.1" and "2.4" compare as
         ' equal. Any other pair compares as strings.
         If IsNumeric(x) And IsNumeric(y) Then
-            Return CInt(x) - CInt(y)
+            Return Math.Round(CDbl(x)).CompareTo(Math.Round(CDbl(y)))
         Else
             Return String.Compare(x.ToString(), y.ToString())
         End If
