@@ -135,6 +135,8 @@ Partial Public Class MainForm
 
             totalscoreString = ""
             userscore = 0
+            TotalSocre = 0
+            iscorrect = True
             wrong = 0
             blank = 0
             dup = 0
@@ -274,9 +276,8 @@ Partial Public Class MainForm
                                 showquestion(counti) = False
                             End If
                         End If
-                        ' iscorrect is cleared after the first candidate, so [$totalscore] is the
-                        ' sum from the first written candidate only and is reused for every later
-                        ' one.
+                        ' TotalSocre and iscorrect are reset for each candidate, so every
+                        ' candidate's [$totalscore] is that candidate's own sum.
                         If iscorrect Then
                             TotalSocre += thescore
                         End If
@@ -312,7 +313,7 @@ Partial Public Class MainForm
                 End If
 
                 finalstring = Replace(finalstring, "[$totalscore]", TotalSocre.ToString)
-                finalstring = Replace(finalstring, "[$userscore]", userscore.ToString)
+                finalstring = Replace(finalstring, "[$userscore]", TotalSocre.ToString)
                 finalstring = Replace(finalstring, "[$dup]", dup.ToString)
                 finalstring = Replace(finalstring, "[$blank]", blank.ToString)
                 finalstring = Replace(finalstring, "[$wrong]", wrong.ToString)
