@@ -66,6 +66,8 @@ Public Class ExportTests
                       Dim written As String = ReadPaper.ExportReport(mf, "1_4", AsXls, ".xls")
                       Assert.EndsWith(".html", written)
                       Assert.Contains("Q1 : <strong>C(3)</strong>", File.ReadAllText(written))
+                      ' Sheet 5's own score, not the first sheet's.
+                      Assert.Contains("Score: 11 / 11", File.ReadAllText(written))
                   End Sub)
     End Sub
 
@@ -78,6 +80,8 @@ Public Class ExportTests
                       mf.additionalvalue.Rows(0).Cells(2).Value = "ID"
                       Assert.Equal({"Q1 Q2 Q3 Both", "2 1 2 2 3", "3 1 2 2 3", "4 1 2 1 3", "5 3 2 1 5"},
                                    XlsRows(ReadPaper.ExportAs(mf, AsXls, ".xls")))
+                      ' Sheet 5's own score, not the first sheet's.
+                      Assert.Contains("Score: 11 / 11", File.ReadAllText(ReadPaper.ExportAs(mf, AsHtml, ".html")))
                   End Sub)
     End Sub
 
