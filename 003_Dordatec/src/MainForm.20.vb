@@ -138,12 +138,12 @@ Partial Public Class MainForm
     Sub ShowErrorMode(ByVal n As Integer)
         Me.ShowErrorsOnlyToolStripMenuItem.Image = If(n = PLAYERMODE.ERROR, My.Resources.ok1, Nothing)
         Me.ShowWholePaperToolStripMenuItem.Image = If(n = PLAYERMODE.ALL, My.Resources.ok1, Nothing)
-        ' The splitter is kept at least 400 wide, and at least 800 in mode 2 when the panels sit
-        ' side by side.
+        ' The splitter is kept at least 400 wide, and at least 800 in error mode when the panels
+        ' sit side by side.
         If Me.SplitContainer1.SplitterDistance < 400 Then
             Me.SplitContainer1.SplitterDistance = 400
         End If
-        If n = 2 And Me.SplitContainer1.Orientation = Orientation.Vertical Then
+        If n = PLAYERMODE.ERROR And Me.SplitContainer1.Orientation = Orientation.Vertical Then
             If Me.SplitContainer1.SplitterDistance < 800 Then
                 Me.SplitContainer1.SplitterDistance = 800
             End If
@@ -160,7 +160,7 @@ Partial Public Class MainForm
     Sub callbuilterrlist()
         ' The form stays disabled until the list worker completes and re-enables it.
         Me.Enabled = False
-        ShowErrorMode(1)
+        ShowErrorMode(PLAYERMODE.ALL)
         CallErrorMode(True)
         viewer.Refresh()
     End Sub
@@ -230,7 +230,7 @@ Partial Public Class MainForm
                 ' here.
                 GlobalProgress.ShowDialog()
             Else
-                ShowErrorMode(2)
+                ShowErrorMode(PLAYERMODE.ERROR)
             End If
         End If
     End Sub
@@ -282,7 +282,7 @@ Partial Public Class MainForm
         GlobalProgress.percentagelb.Text = e.ProgressPercentage & "%"
     End Sub
     Private Sub buildErrorlist_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
-        ShowErrorMode(2)
+        ShowErrorMode(PLAYERMODE.ERROR)
         If Not ErrorWorkCancelled Then
             viewer.Refresh()
         Else

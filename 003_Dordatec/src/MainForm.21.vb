@@ -266,9 +266,9 @@ Partial Public Class MainForm
             ElseIf e.Control And e.KeyCode = Keys.G Then
                 CallInitSize()
             ElseIf e.Control And e.KeyCode = Keys.D1 Then
-                ShowErrorMode(1)
+                ShowErrorMode(PLAYERMODE.ALL)
             ElseIf e.Control And e.KeyCode = Keys.D2 Then
-                ShowErrorMode(2)
+                ShowErrorMode(PLAYERMODE.ERROR)
             ElseIf e.Control And e.KeyCode = Keys.X Then
                 callbuilterrlist()
             ElseIf e.Control And e.KeyCode = Keys.R Then

@@ -398,11 +398,11 @@ Partial Public Class MainForm
 
 
     ''' <summary>
-    ''' n = 2 targets errormodeviewer; any other value targets viewer.
+    ''' PLAYERMODE.ERROR targets errormodeviewer; any other value targets viewer.
     ''' </summary>
     Public Sub TellFlashMode(ByVal n As Integer)
         Dim tempviewer As MyFLashPlayer = viewer
-        If n = 2 Then
+        If n = PLAYERMODE.ERROR Then
             tempviewer = errormodeviewer
         End If
 
@@ -412,9 +412,9 @@ Partial Public Class MainForm
         ' The current time is appended so each call passes a different string, even for the same
         ' n.
         Call SetflashVar("showlistmode", n.ToString & "?" & Now.ToString, tempviewer)
-        If n = 1 Then
-            ' autozoom and smoothmoving are sent only for n = 1, through the overload without a
-            ' viewer argument.
+        If n = PLAYERMODE.ALL Then
+            ' autozoom and smoothmoving are sent only for PLAYERMODE.ALL, through the overload
+            ' without a viewer argument.
             If CurPaperConfig.AutoZoom Then
                 Call SetflashVar("autozoom", "true")
             Else

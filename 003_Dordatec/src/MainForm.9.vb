@@ -332,7 +332,7 @@ Partial Public Class MainForm
             viewer.Play()
             viewer.Movie = x
 
-            ShowErrorMode(1)
+            ShowErrorMode(PLAYERMODE.ALL)
         End If
         AddPathHistory(CurPaperConfig.PaperTitle, CurPaperConfig.PaperPath)
         loadquelist("")
