@@ -16,7 +16,7 @@ Partial Public Class MainForm
         ' Question indexes below this are columns of the scanned sheet and the rest are special
         ' questions. For example, 24 grid columns leave 20 sheet questions.
         Dim PaperColumnCount As Integer = mydatagrid.ColumnCount - 4
-        Dim counti, countj, userscore, show, dup, blank, wrong, t As Integer
+        Dim counti, countj, show, dup, blank, wrong, t As Integer
         Dim outformat As String
         Dim content, tempfilestring, total_score_str As String
         Dim showquestion As Boolean() 'flags of the questions to show
@@ -116,13 +116,11 @@ Partial Public Class MainForm
         Dim finalstring As String = ""
         Dim totalscoreString As String = ""
         Dim TotalSocre As Double = 0
-        userscore = 0
         Dim currrank As Integer = 0
         blank = 0
         dup = 0
         wrong = 0
         Dim currpage As Integer = 0
-        Dim iscorrect As Boolean = True
         Dim currentBarcode As Integer = 0
         show = 0
         ' This is the number of candidates per page. Non-numeric or values below 1 become 1.
@@ -134,9 +132,7 @@ Partial Public Class MainForm
         For counti = 0 To total - 1
 
             totalscoreString = ""
-            userscore = 0
             TotalSocre = 0
-            iscorrect = True
             wrong = 0
             blank = 0
             dup = 0
@@ -276,11 +272,9 @@ Partial Public Class MainForm
                                 showquestion(counti) = False
                             End If
                         End If
-                        ' TotalSocre and iscorrect are reset for each candidate, so every
-                        ' candidate's [$totalscore] is that candidate's own sum.
-                        If iscorrect Then
-                            TotalSocre += thescore
-                        End If
+                        ' TotalSocre is reset for each candidate, so every candidate's
+                        ' [$totalscore] is that candidate's own sum.
+                        TotalSocre += thescore
                         totalscoreString = totalscoreString + Replace(total_score_str, "[$value]", Quenames(countj) + " : <strong>" + the_answer + "(" + CStr(thescore) + ")</strong><br />")
 
                         wrong += 1
@@ -307,10 +301,6 @@ Partial Public Class MainForm
                     End If
 
                 Next
-
-                If iscorrect Then
-                    iscorrect = False
-                End If
 
                 finalstring = Replace(finalstring, "[$totalscore]", TotalSocre.ToString)
                 finalstring = Replace(finalstring, "[$userscore]", TotalSocre.ToString)

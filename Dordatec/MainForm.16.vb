@@ -231,14 +231,12 @@ Partial Public Class MainForm
         Dim tempQueString As String = ""
         Dim tempOptionString As String = ""
 
-        Dim valueIndex As Integer = 0
         Dim userscore As Double = 0
         Dim wrongCount As Integer = 0
         Dim blankCount As Integer = 0
         Dim dupCount As Integer = 0
         Dim pagecounter As Integer = 0
         Dim QueCounter As Integer = 0
-        Dim ShowTitle As Boolean = True
         Dim AnaString As String = ""
         Dim ShowRankNo As Integer = 0
         Dim pageSizeValue As Integer = 0
@@ -256,9 +254,7 @@ Partial Public Class MainForm
             wrongCount = 0
             blankCount = 0
             dupCount = 0
-            valueIndex = 0
             userscore = 0
-            ShowTitle = True
             cellindex = 0
             QueCounter = 0
             AnaString = ""
@@ -420,11 +416,9 @@ Partial Public Class MainForm
                         If IsBlankValue(reportdatalist.Rows(qIndex).Cells(QueTitles(QueNo)).Value.ToString) Then blankCount += 1
                         If IsDupValue(reportdatalist.Rows(qIndex).Cells(QueTitles(QueNo)).Value.ToString) Then dupCount += 1
                     End If
-                    If ShowTitle Then
-                        ' ShowTitle and userscore are reset for each sheet, so every sheet's
-                        ' [$totalscore] shows that sheet's own sum.
-                        userscore += score
-                    End If
+                    ' userscore is reset for each sheet, so every sheet's [$totalscore] shows
+                    ' that sheet's own sum.
+                    userscore += score
 
                     AnaString &= Replace(SingleQue, "[$value]", QueTitles(QueNo) & " : " & "<strong>" & qValue & "(" & score & ")</strong><br />")
 
@@ -472,8 +466,6 @@ Partial Public Class MainForm
             Next
 
             HasListTitle = True
-
-            If ShowTitle Then ShowTitle = False
 
             tempQueString = Replace(tempQueString, "[$totalscore]", userscore.ToString)
             tempQueString = Replace(tempQueString, "[$userscore]", userscore.ToString)

@@ -218,13 +218,11 @@ Partial Public Class MainForm
         Dim reader As OleDbDataReader = MyComm.ExecuteReader()
         If reader.Read = True Then
             LoginForm1.Show()
-            reader.Close()
-            MyComm.Dispose()
         Else
-            reader.Close()
-            MyComm.Dispose()
             Me.Enabled = True
         End If
+        reader.Close()
+        MyComm.Dispose()
         conn.Close()
     End Function
     Public Function AskForSaving() As MsgBoxResult
