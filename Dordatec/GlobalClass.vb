@@ -298,7 +298,6 @@ Public Class HoughTransform
             Root(2) = 3 * imgwidth / 4
             Root(3) = 3 * imgheight / 8
         End If
-        IsStandard = True
         Init()
         If IsStandard Then
             For y = Root(1) To Root(3)

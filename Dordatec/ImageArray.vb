@@ -190,7 +190,7 @@ Public Class ImageArray
 
     Public Sub Bold(ByVal distance As Integer)
         ' A fresh IsMarked lets BeBlack paint pixels that were marked by an earlier pass.
-        ReDim IsMarked(imgHeight, imgWidth)
+        ReDim IsMarked(imgWidth, imgHeight)
         ' distance must be positive. Each dark grid pixel blackens the square from (i-distance,
         ' j-distance) to (i, j).
         For j = 0 To imgHeight - 1 Step distance
@@ -226,6 +226,7 @@ Public Class ImageArray
 
                 rgbValues(RootIndex * 4 - 3 - 1) = 255
                 rgbValues(RootIndex * 4 - 2 - 1) = 255
+                rgbValues(RootIndex * 4 - 1 - 1) = 255
                 rgbValues(RootIndex * 4 - 1) = 255
             Next
         Next
@@ -358,9 +359,12 @@ Public Class ImageArray
 
         For j = bk.Ty To bk.By
             For i = bk.Tx To bk.Bx
+                ' As in IsBlack32(i, j), (i, j) is buffer pixel (i-1, j-1), so row 0 and column 0
+                ' hold none.
+                If j < 1 Or i < 1 Then Continue For
                 Dim RootIndex As Integer = (j - 1) * imgWidth + i
                 ' Pixels that fail IsWhite32, mid-tones included, become opaque black.
-                If Not IsWhite32(i, j) Then
+                If Not IsWhite32(RootIndex * 4 - 4) Then
                     rgbValues(RootIndex * 4 - 3 - 1) = 0
                     rgbValues(RootIndex * 4 - 2 - 1) = 0
                     rgbValues(RootIndex * 4 - 1 - 1) = 0
@@ -436,6 +440,8 @@ Public Class ImageArray
         If imglocked Then UnlockImg(True)
 
         Me.img = New Bitmap(bm, width, height)
+        bm.Dispose()
+        ReDim IsMarked(width, height)
         ReSize = img
 
     End Function
@@ -687,7 +693,7 @@ Public Class ImageArray
     Public Function SubtractPixels(ByVal bk As Block, ByRef sample As ImageArray) As Integer
 
         Dim distance As Integer = 0
-        Dim risk(7) As Integer
+        Dim risk(3) As Integer
         For a = bk.Ty To bk.By
             For b = bk.Tx To bk.Bx
                 Dim Ob As Integer = b - bk.Tx
@@ -1187,6 +1193,7 @@ Public Class ImageArray
 
         g2.DrawImage(Me.img, points)
 
+        Me.img.Dispose()
         Me.img = bmp2
 
         ' Leaves the new image locked, with imgWidth, imgHeight and rgbValues refreshed.

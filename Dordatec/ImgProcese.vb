@@ -32,9 +32,7 @@ Public Class ImgProcese
 
     ''' <summary>Turns the page by radian, clockwise when positive; 90° and 270° swap its sides.</summary>
     Public Sub RotateImage(ByVal radian As Double)
-        Dim old As Bitmap = _img.img
         _img.RotateImage(radian)
-        old.Dispose()
         ReDim _img.IsMarked(_img.imgWidth, _img.imgHeight)
     End Sub
 

@@ -121,4 +121,50 @@ Public Class ImgProceseTests
             End Using
         End Using
     End Sub
+
+    ''' <summary>A white w x h image with the given buffer pixels dark grey, locked.</summary>
+    Private Shared Function Dots(ByVal w As Integer, ByVal h As Integer, ByVal ParamArray dark As Point()) As ImageArray
+        Using bmp As New Bitmap(w, h)
+            Using g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+            End Using
+            For Each d As Point In dark
+                bmp.SetPixel(d.X, d.Y, Color.FromArgb(100, 100, 100))
+            Next
+            Return New ImageArray(bmp, True)
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub BlockOperationsWorkOnTheBlocksOwnPixels()
+        ' ConverTo1Bit blackens the dark pixel it tests, also in a block on row 0.
+        Using img As ImageArray = Dots(20, 20, New Point(5, 5))
+            img.ConverTo1Bit(New Block(0, 0, 10, 10))
+            Assert.Equal(0, img.rgbValues((5 * 20 + 5) * 4 + 2))
+            Assert.True(img.IsBlack32(6, 6))
+        End Using
+        ' ColorTransform whitens every channel.
+        Using img As ImageArray = Dots(20, 20, New Point(4, 5))
+            img.ColorTransform(New Block(1, 1, 10, 10))
+            Assert.True(img.IsWhite32(4, 5))
+        End Using
+        ' A dark pixel the white sample lacks adds its squared distance to the sample's nearest side.
+        Using img As ImageArray = Dots(30, 30, New Point(3, 2)), sample As ImageArray = Dots(10, 10)
+            Assert.Equal(4, img.SubtractPixels(New Block(1, 1, 10, 10), sample))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MarksFitAWideOrEnlargedImage()
+        Using img As ImageArray = Dots(60, 20, New Point(40, 10), New Point(41, 10), New Point(40, 11), New Point(41, 11))
+            img.Bold(2)
+            Assert.True(img.IsBlack32(40, 10))
+        End Using
+        Using img As ImageArray = Dots(100, 50)
+            img.ReSize()
+            img.LockImg()
+            img.MarkArea(2000, 1000, 2001, 1001)
+            Assert.True(img.IsMarked(2001, 1001))
+        End Using
+    End Sub
 End Class
