@@ -343,12 +343,13 @@ Partial Public Class MainForm
 
 
                 ' Without any extra columns, the first cell falls back to the identity column; PDF
-                ' picks the first entry if none is chosen.
+                ' and xls pick the first entry if none is chosen.
                 If otherstrcount = 0 Then
                     If OutPut_Mode = "pdf" Then
                         If Identity.Text = "" Then Identity.SelectedIndex = 0
                         otherstrpara.Add(New Phrase(reportdatalist.Rows(quepointer).Cells(Identity.Text).Value.ToString, pdf.CellFont(New BaseColor(227, 108, 10), 10, True)))
                     ElseIf OutPut_Mode = "xls" Then
+                        If Identity.Text = "" Then Identity.SelectedIndex = 0
                         tmpotherstring = tmpotherstring + reportdatalist.Rows(quepointer).Cells(Identity.Text).Value.ToString
                     End If
                 End If
@@ -506,6 +507,7 @@ Partial Public Class MainForm
                 IO.File.Delete(savepath.Text)
                 IO.File.WriteAllBytes(savepath.Text, outputFile.GetBuffer())
             Catch ex1 As Exception
+                MsgBox(ex1.Message)
             End Try
         Else
             'delete old output file

@@ -37,6 +37,7 @@ Partial Public Class MainForm
             sphtml = "pdf"
         Else
             If savepath.Text = "" Then savepath.Text = CurPaperConfig.PaperPath + "/output.html"
+            savepath.Text = IO.Path.ChangeExtension(savepath.Text, ".html")
         End If
 
         ' Line breaks are stripped because the marker patterns below use "." without Singleline,

@@ -168,7 +168,6 @@ Partial Public Class MainForm
                     End If
                     content = content & Replace(row_1, "[$imglist]", rowtmp)
                 End If
-                queout += 1
             End If
         Next
         If ot = "pdf" Then
@@ -418,7 +417,8 @@ Partial Public Class MainForm
 
         Array.Sort(score)
         For i = 0 To score.Length - 1
-            If score(i) < ((iRange + 1) * 10) Then ret(iRange) = i + 1
+            iRange = Math.Min(score(i) \ RangeSize, ret.Length - 1)
+            If score(i) < ((iRange + 1) * RangeSize) Then ret(iRange) = i + 1
         Next
 
         Return ret

@@ -43,7 +43,7 @@ Partial Public Class MainForm
             ' The last grid row is the empty new-row line, so it is skipped. Rows missing a column
             ' or a direction add nothing.
             For i As Integer = 0 To sortordergrid.RowCount() - 2
-                If sortordergrid.Rows(i).Cells(1).Value.ToString() <> "" And sortordergrid.Rows(i).Cells(2).Value.ToString() <> "" Then
+                If Convert.ToString(sortordergrid.Rows(i).Cells(1).Value) <> "" And Convert.ToString(sortordergrid.Rows(i).Cells(2).Value) <> "" Then
 
                     If sortordergrid.Rows(i).Cells(2).Value.ToString = "↑" Then
                         keywords &= "[" & GetQueName(sortordergrid.Rows(i).Cells(1).Value.ToString()) & "] asc,"
@@ -54,13 +54,15 @@ Partial Public Class MainForm
 
                 End If
             Next
-            keywords = keywords.Substring(0, keywords.Length - 1)
-            ' An existing ORDER BY clause is replaced together with everything after it. When
-            ' there is none, the sort clause from the grid is appended instead.
-            If Regex.Matches(conString1, "\ order\ by\ ([^\]]{1,100})", RegexOptions.IgnoreCase).Count > 0 Then
-                conString1 = Regex.Replace(conString1, "\ order\ by\ (.*)", keywords, RegexOptions.IgnoreCase)
-            Else
-                conString1 &= keywords
+            If keywords <> " order by " Then
+                keywords = keywords.Substring(0, keywords.Length - 1)
+                ' An existing ORDER BY clause is replaced together with everything after it. When
+                ' there is none, the sort clause from the grid is appended instead.
+                If Regex.Matches(conString1, "\ order\ by\ ([^\]]{1,100})", RegexOptions.IgnoreCase).Count > 0 Then
+                    conString1 = Regex.Replace(conString1, "\ order\ by\ (.*)", keywords, RegexOptions.IgnoreCase)
+                Else
+                    conString1 &= keywords
+                End If
             End If
         End If
         ' This removes the leading and trailing commas from ColNameList, so ",a,b," becomes "a,b".
@@ -277,6 +279,7 @@ Partial Public Class MainForm
         If CurPaperConfig.DatabaseIsReady = False Then
             MsgBox(My.Resources.Msg25, MsgBoxStyle.Exclamation)
             MainTabControl.SelectTab(1)
+            Return
         End If
         ' An empty result grid is filled by running the filter first, so the export reflects the
         ' current filter.

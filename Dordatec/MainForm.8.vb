@@ -126,6 +126,8 @@ Partial Public Class MainForm
         While datar.Read
             Me.sqlinput3.Items.Add(datar.Item(0))
         End While
+        datar.Close()
+        adptr.Dispose()
 
     End Sub
 
@@ -224,46 +226,46 @@ Partial Public Class MainForm
         Else
             Me.Buttondone.Enabled = False
         End If
-        ' RowCount > 1 because the sort grid's last row is its empty new row, which the loop below
-        ' also skips.
-        If Me.reportdatalist.RowCount = 0 Or Me.sortordergrid.RowCount > 1 Then
-            Call dofiltering()
-            ' 计算客观题分数
-            If Me.sortordergrid.RowCount > 1 Then
-                For i As Integer = 0 To Me.sortordergrid.RowCount - 2
-                    ' When a sort column matches Spe18 or Spe19, scores are counted and the filter
-                    ' rerun so the result holds the new scores.
-                    If InStr(" " + My.Resources.Spe18 + "," + My.Resources.Spe19, Me.sortordergrid.Rows(i).Cells(1).Value.ToString) > 0 Then
-                        ' 计算分数
-                        Call CountScore()
-                        Call dofiltering()
-                        Me.CurPaperConfig.ScoreCounted = True
-                    End If
-                Next
-            End If
-        End If
-        ' Nothing matched the filter: the button is re-enabled and the output step is left.
-        If Me.reportdatalist.RowCount = 0 Then
-            Me.MainTabControl.SelectTab(4)
-            Me.Buttondone.Enabled = True
-            Exit Sub
-        End If
-        If Me.savepath.Text = "" Then
-            Me.savepath.Text = Me.CurPaperConfig.PaperPath
-            ' "> 0" means an extension at the very start of the format text is not matched and
-            ' falls through to .html.
-            If Me.outputformat.Text.ToLower.IndexOf(".pdf") > 0 Then
-                Me.savepath.Text += ".pdf"
-            Else
-                If Me.outputformat.Text.ToLower.IndexOf(".xls") > 0 Then
-                    Me.savepath.Text += ".xls"
-                Else
-                    Me.savepath.Text += ".html"
+        Try
+            ' RowCount > 1 because the sort grid's last row is its empty new row, which the loop
+            ' below also skips.
+            If Me.reportdatalist.RowCount = 0 Or Me.sortordergrid.RowCount > 1 Then
+                Call dofiltering()
+                ' 计算客观题分数
+                If Me.sortordergrid.RowCount > 1 Then
+                    For i As Integer = 0 To Me.sortordergrid.RowCount - 2
+                        ' When a sort column matches Spe18 or Spe19, scores are counted and the
+                        ' filter rerun so the result holds the new scores.
+                        If InStr(" " + My.Resources.Spe18 + "," + My.Resources.Spe19, Convert.ToString(Me.sortordergrid.Rows(i).Cells(1).Value)) > 0 Then
+                            ' 计算分数
+                            Call CountScore()
+                            Call dofiltering()
+                            Me.CurPaperConfig.ScoreCounted = True
+                        End If
+                    Next
                 End If
             End If
-        End If
+            ' Nothing matched the filter: the button is re-enabled and the output step is left.
+            If Me.reportdatalist.RowCount = 0 Then
+                Me.MainTabControl.SelectTab(4)
+                Me.Buttondone.Enabled = True
+                Exit Sub
+            End If
+            If Me.savepath.Text = "" Then
+                Me.savepath.Text = Me.CurPaperConfig.PaperPath
+                ' "> 0" means an extension at the very start of the format text is not matched and
+                ' falls through to .html.
+                If Me.outputformat.Text.ToLower.IndexOf(".pdf") > 0 Then
+                    Me.savepath.Text += ".pdf"
+                Else
+                    If Me.outputformat.Text.ToLower.IndexOf(".xls") > 0 Then
+                        Me.savepath.Text += ".xls"
+                    Else
+                        Me.savepath.Text += ".html"
+                    End If
+                End If
+            End If
 
-        Try
 
             ' Only the 1_x reports count objective scores first, and only if not already counted
             ' in this run.

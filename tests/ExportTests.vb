@@ -27,6 +27,19 @@ Public Class ExportTests
                       Dim text As String = File.ReadAllText(ReadPaper.ExportReport(mf, "1_1", AsHtml, ".html"))
                       Assert.Contains("Without blank or duplicate: 2 &middot; With blank or duplicate: 2", text)
                       Assert.Contains("<td>5</td><td></td><td>0</td><td>0</td><td>2</td><td>2</td><td>2</td><td>5</td><td>40%</td>", text)
+                      ' With no identity column chosen, xls takes the first, as PDF does.
+                      ReadPaper.ChooseReport(mf, "1_1")
+                      mf.MainTabControl.SelectTab(5)
+                      mf.Identity.SelectedIndex = -1
+                      Assert.Equal("2 0 0 1 5 100%", XlsRows(ReadPaper.ExportAs(mf, AsXls, ".xls"))(1))
+                      ' An xls that can't be written says why.
+                      mf.savepath.Text = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"), "report.xls")
+                      Dim why As String = Assert.ThrowsAny(Of IOException)(Sub() File.WriteAllBytes(mf.savepath.Text, {})).Message
+                      Ui.Messages.Clear()
+                      Ui.MessageAnswers.Enqueue(DialogResult.OK)
+                      Ui.MessageAnswers.Enqueue(DialogResult.Cancel)
+                      Press(mf.Buttondone)
+                      Assert.Equal(why, Ui.Messages.First())
                   End Sub)
     End Sub
 
@@ -36,6 +49,7 @@ Public Class ExportTests
                       Dim text As String = ReadPaper.PdfText(ReadPaper.ExportReport(mf, "1_2", AsPdf, ".pdf"))
                       Assert.Contains("3 Q1 : Blank=>A Q2 : A=>B Q3 : A,C Score2/5 Duplicate0 Blank1 Wrong2 Rank:2", text)
                       Assert.Contains("Total: 4 Correct: 2 Others: 2", text)
+                      Assert.EndsWith(".html", ReadPaper.ExportReport(mf, "1_2", AsXls, ".xls"))
                   End Sub)
     End Sub
 
@@ -55,6 +69,8 @@ Public Class ExportTests
         WithPaper(Sub(mf)
                       Dim text As String = File.ReadAllText(ReadPaper.ExportReport(mf, "1_3", AsHtml, ".html"))
                       Assert.Contains("<tr><td>2</td><td>2</td><td>2</td><td>0</td><td>2</td>", text)
+                      ' Bands of 15 out of 100: each holds the count up to it.
+                      Assert.Equal({1, 3, 4, 0, 0, 0, 0}, mf.ScoreRange({40, 15, 5, 15}, 100, 15))
                   End Sub, {"6", "0", "C", "A", "B"})
     End Sub
 
@@ -121,6 +137,10 @@ Public Class ExportTests
                       Dim report As String = File.ReadAllText(ReadPaper.ExportAs(mf, AsHtml, ".html"))
                       Assert.Equal({"2", "3", "4", "5"}, System.Text.RegularExpressions.Regex.Matches(report, "/image/QueImg/sheet_(\d)_AbsID_P_1_pic4\.gif").
                                    Cast(Of System.Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value))
+                      ' Two image questions in pages of two: the break follows the second.
+                      mf.CurPaperConfig.StructureRow.Cell(2).Type = DataCell.DataType.image
+                      mf.PageSize.Text = "2"
+                      Assert.Contains("<img class=""breaker"" />", File.ReadAllText(ReadPaper.ExportAs(mf, AsHtml, ".html")))
                   End Sub)
     End Sub
 
@@ -139,6 +159,38 @@ Public Class ExportTests
         WithPaper(Sub(mf)
                       Dim text As String = ReadPaper.PdfText(ReadPaper.ExportReport(mf, "6_0", AsPdf, ".pdf"))
                       Assert.Contains("Q2 A 1 25% B 2 50% Blank 0 0% Duplicate 1 25% Q3 A 3 75%", text)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AnExportWhoseFilterFailsSaysWhyAndCanBePressedAgain()
+        WithPaper(Sub(mf)
+                      ReadPaper.ChooseReport(mf, "1_1")
+                      mf.MainTabControl.SelectTab(5)
+                      mf.sql.Text = "Select * from [database] where cint([Nope]) > 1"
+                      Dim written As String = ReadPaper.ExportAs(mf, AsHtml, ".html")
+                      Assert.False(File.Exists(written))
+                      Assert.True(mf.Buttondone.Enabled)
+                      ' A sort row with no column is left out.
+                      mf.sql.Text = ""
+                      mf.sortordergrid.Rows.Add()
+                      mf.sortordergrid.Rows(0).Cells(2).Value = "↑"
+                      Assert.Contains("40%", File.ReadAllText(ReadPaper.ExportAs(mf, AsHtml, ".html")))
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RawExportBeforeTheDataIsReadyOnlySaysSo()
+        WithPaper(Sub(mf)
+                      mf.CurPaperConfig.DatabaseIsReady = False
+                      Dim asked As Boolean = False
+                      Ui.WhenShown(Of Form)(Sub(f)
+                                                asked = True
+                                                f.Controls.OfType(Of Button).First(Function(b) b.Text = "Cancel").PerformClick()
+                                            End Sub)
+                      mf.ExportDataToolStripMenuItem.PerformClick()
+                      Assert.Equal(Dordatec.My.Resources.Resources.Msg25, Ui.Messages.Last())
+                      Assert.False(asked)
                   End Sub)
     End Sub
 

@@ -209,6 +209,10 @@ Public Class ReportTests
                    mf.sortordergrid.Rows(0).Cells(2).Value = "↑"
                    Press(mf.Button18)
                    Assert.Equal("2,3", ids())
+                   ' A sort row with no column is left out, and the query keeps its own order.
+                   mf.sortordergrid.Rows(0).Cells(1).Value = Nothing
+                   Press(mf.Button18)
+                   Assert.Equal("3,2", ids())
                End Sub)
     End Sub
 
