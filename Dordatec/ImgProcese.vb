@@ -18,10 +18,7 @@ Public Class ImgProcese
         _img = img
         ' ImageArray.ReSize puts in an unlocked bitmap of another size and keeps the old buffer and
         ' sizes; lock the new one so that everything below reads the page as it now is.
-        If img.img.Width <> img.imgWidth Or img.img.Height <> img.imgHeight Then
-            img.LockImg()
-            ReDim img.IsMarked(img.imgWidth, img.imgHeight)
-        End If
+        If img.img.Width <> img.imgWidth Or img.img.Height <> img.imgHeight Then img.LockImg()
     End Sub
 
     Public ReadOnly Property CurImg As ImageArray
