@@ -58,6 +58,7 @@ Public Class ImageArray
     Private Min_Y As Integer
     Private Max_X As Integer
     Private Max_Y As Integer
+    Private pendingPixels As New Stack(Of Point)
 
     Enum LineStyle As Short
         Solid = 1
@@ -233,9 +234,9 @@ Public Class ImageArray
     End Function
 
     ''' <summary>
-    ''' Recursive 4-neighbour flood fill over dark pixels inside boundary (edges inclusive). Call
-    ''' with start=1 to reset the bounding box and cur_dot_area. Recursion depth grows with the size
-    ''' of the region.
+    ''' 4-neighbour flood fill over dark pixels inside boundary (edges inclusive). Call with start=1
+    ''' to reset the bounding box and cur_dot_area. Later calls leave the neighbours on a stack that
+    ''' the start=1 call works through, so the call depth stays at two whatever the region's size.
     ''' </summary>
     Public Sub StartToGo(ByVal x As Integer, ByVal y As Integer, ByVal start As Integer, ByRef boundary As Block, ByVal forcetowhite As Boolean)
         ' The bounding box is updated before the dark and boundary test, so it can include
@@ -276,11 +277,16 @@ Public Class ImageArray
                 MarkPixel(x, y)
             End If
 
-            If IsBlack32(x - 1, y) Then StartToGo(x - 1, y, 0, boundary, forcetowhite)
-            If IsBlack32(x + 1, y) Then StartToGo(x + 1, y, 0, boundary, forcetowhite)
-            If IsBlack32(x, y + 1) Then StartToGo(x, y + 1, 0, boundary, forcetowhite)
-            If IsBlack32(x, y - 1) Then StartToGo(x, y - 1, 0, boundary, forcetowhite)
+            If IsBlack32(x - 1, y) Then pendingPixels.Push(New Point(x - 1, y))
+            If IsBlack32(x + 1, y) Then pendingPixels.Push(New Point(x + 1, y))
+            If IsBlack32(x, y + 1) Then pendingPixels.Push(New Point(x, y + 1))
+            If IsBlack32(x, y - 1) Then pendingPixels.Push(New Point(x, y - 1))
         End If
+
+        Do While start = 1 And pendingPixels.Count > 0
+            Dim p As Point = pendingPixels.Pop()
+            StartToGo(p.X, p.Y, 0, boundary, forcetowhite)
+        Loop
     End Sub
 
     Public Function KeepItOrNot(ByVal minlength As Integer) As Boolean
@@ -458,6 +464,7 @@ Public Class ImageArray
             For i = Root(0) To Root(2) Step Range
                 If IsAvoidColor(i, J) And Not IsMarked(i, J) Then
                     IsMarked(i, J) = True
+                    bk = New Block(0, 0, 0, 0)
 
                     bk.Tx = DefindSides(i, J, 4, Root, lstyle)
                     If bk.Tx > 20 Then

@@ -167,4 +167,30 @@ Public Class ImgProceseTests
             Assert.True(img.IsMarked(2001, 1001))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub AFillAndATraceKeepToTheirOwnPixels()
+        ' A dark region of a million pixels is filled without running out of stack.
+        Using bmp As New Bitmap(1000, 1000)
+            Using g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.Black)
+            End Using
+            Using img As New ImageArray(bmp, True)
+                img.StartToGo(500, 500, 1, New Block(0, 0, 999, 999), False)
+                Assert.True(img.IsMarked(1, 998) And img.IsMarked(998, 1))
+            End Using
+        End Using
+        ' A tall box too narrow for the area is rejected; a later dot whose left side stops near
+        ' the edge does not take the box's top, right and bottom.
+        Using bmp As New Bitmap(200, 100)
+            Using g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                g.DrawRectangle(Pens.Black, 80, 25, 70, 60)
+                g.FillRectangle(Brushes.Black, 12, 93, 4, 4)
+            End Using
+            Using img As New ImageArray(bmp, True)
+                Assert.Equal(0, img.FindBlockFromArea({0, 0, 199, 99}, ImageArray.LineStyle.Solid).Bx)
+            End Using
+        End Using
+    End Sub
 End Class
